@@ -1,0 +1,55 @@
+Partial Class frmReaders
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents dgvReaders As DataGridView
+    Friend WithEvents lblReaderName As Label
+    Friend WithEvents txtReaderName As TextBox
+    Friend WithEvents lblReaderType As Label
+    Friend WithEvents ComboReaderType As ComboBox
+    Friend WithEvents CheckBacklight As CheckBox
+    Friend WithEvents CheckBuzzer As CheckBox
+    Friend WithEvents lblRelayTime1 As Label
+    Private WithEvents txtRelayTime1 As TextBox
+    Friend WithEvents lblRelayTime2 As Label
+    Friend WithEvents lblCardWiegand As Label
+    Friend WithEvents ComboCardWiegand As ComboBox
+    Friend WithEvents lblKeypadWiegand As Label
+    Friend WithEvents ComboKeypadWiegand As ComboBox
+    Friend WithEvents btnDelete As Button
+    Friend WithEvents btnAdd As Button
+    Private WithEvents txtRelayTime2 As TextBox
+    Friend WithEvents lblRelayModes2 As Label
+    Friend WithEvents lblRelayModes1 As Label
+    Friend WithEvents colReaderName As DataGridViewTextBoxColumn
+    Friend WithEvents colRedBr As DataGridViewTextBoxColumn
+    Friend WithEvents btnSave As Button
+    Friend WithEvents btnClose As Button
+    Friend WithEvents lblRelay1Name As Label
+    Friend WithEvents lblRelay2Name As Label
+    Friend WithEvents txtRelay1Name As TextBox
+    Friend WithEvents txtRelay2Name As TextBox
+    Friend WithEvents lblSerial As Label
+    Friend WithEvents txtReaderSerial As TextBox
+    Friend WithEvents btnAvailableReaders As Button
+    Friend WithEvents btnUpdateReader As Button
+    Friend WithEvents tlpReaders As TableLayoutPanel
+    Friend WithEvents lblPairingKey As Label
+    Friend WithEvents lblPassword As Label
+    Friend WithEvents txtPairingKey As TextBox
+    Friend WithEvents txtPassword As TextBox
+    Friend WithEvents flpBLEButtons As FlowLayoutPanel
+    Friend WithEvents btnActivateDoor2 As Button
+    Friend WithEvents btnActivateDoor1 As Button
+    Friend WithEvents btnGetEvents As Button
+    Friend WithEvents btnKeepUnlock2 As Button
+    Friend WithEvents btnLockDoor2 As Button
+    Friend WithEvents btnKeepUnlock1 As Button
+    Friend WithEvents btnLockDoor1 As Button
+    Friend WithEvents btnChangePassword As Button
+    Friend WithEvents btnGetReaderPropertiees As Button
+    Friend WithEvents btnFirmwareUpdate As Button
+    Friend WithEvents btnHelp As Button
+    Friend WithEvents btnUploadUserToReader As Button
+    Friend WithEvents btnDetectReaderType As Button
+    Friend WithEvents lblPasswordChars As Label
+End Class
