@@ -188,11 +188,11 @@ Public Class Reader
             ' Checksum of bytes 1..5, stored at index 6. For CardType 2: 1+6+7+2+0 = 16 = &H10.
             outputReportBuffer(6) = CalcChecksum(outputReportBuffer(2) - 1, outputReportBuffer)
 
-            ' CommunicationSuccess is cleared after this call; the wait below ends on the next
-            ' completed read or after 2 s.
+            ' CommunicationSuccess is cleared before the request goes out, so a quick reply is not
+            ' lost; the wait below ends on the next completed read or after 2 s.
+            CommunicationSuccess = False
             ReadAndWriteToDevice(True)
 
-            CommunicationSuccess = False
             lngEventTimer = Now.Ticks + lngEventWaitTime
 
             ' Sleep(0) and DoEvents keep the message pump running during the wait, so WndProc, the
@@ -304,9 +304,9 @@ Public Class Reader
             ' Length &HF: checksum of bytes 1..14, stored at index 15.
             outputReportBuffer(15) = CalcChecksum(outputReportBuffer(2) - 1, outputReportBuffer)
 
+            CommunicationSuccess = False
             ReadAndWriteToDevice(True)
 
-            CommunicationSuccess = False
             lngEventTimer = Now.Ticks + lngEventWaitTime
 
             Do
@@ -361,9 +361,9 @@ Public Class Reader
             outputReportBuffer(14) = 0
             outputReportBuffer(15) = CalcChecksum(outputReportBuffer(2) - 1, outputReportBuffer)
 
+            CommunicationSuccess = False
             ReadAndWriteToDevice(True)
 
-            CommunicationSuccess = False
             lngEventTimer = Now.Ticks + lngEventWaitTime
 
             Do
@@ -417,9 +417,9 @@ Public Class Reader
             System.Array.ConstrainedCopy(Data, 0, outputReportBuffer, 15, 16)
             outputReportBuffer(31) = CalcChecksum(outputReportBuffer(2) - 1, outputReportBuffer)
 
+            CommunicationSuccess = False
             ReadAndWriteToDevice(True)
 
-            CommunicationSuccess = False
             lngEventTimer = Now.Ticks + lngEventWaitTime
 
             Do
@@ -465,9 +465,9 @@ Public Class Reader
             System.Array.ConstrainedCopy(Data, 0, outputReportBuffer, 15, 16)
             outputReportBuffer(31) = CalcChecksum(outputReportBuffer(2) - 1, outputReportBuffer)
 
+            CommunicationSuccess = False
             ReadAndWriteToDevice(True)
 
-            CommunicationSuccess = False
             lngEventTimer = Now.Ticks + lngEventWaitTime
 
             Do
@@ -518,9 +518,9 @@ Public Class Reader
 
             outputReportBuffer(31) = CalcChecksum(outputReportBuffer(2) - 1, outputReportBuffer)
 
+            CommunicationSuccess = False
             ReadAndWriteToDevice(True)
 
-            CommunicationSuccess = False
             lngEventTimer = Now.Ticks + lngEventWaitTime
 
             Do
@@ -561,9 +561,9 @@ Public Class Reader
             System.Array.ConstrainedCopy(NewKeyB, 0, outputReportBuffer, 25, 6)
             outputReportBuffer(31) = CalcChecksum(outputReportBuffer(2) - 1, outputReportBuffer)
 
+            CommunicationSuccess = False
             ReadAndWriteToDevice(True)
 
-            CommunicationSuccess = False
             lngEventTimer = Now.Ticks + lngEventWaitTime
 
             Do

@@ -15,6 +15,14 @@ Public Class MDIMain
 
         AddHandler Closing, AddressOf MDIMain_Closing
     End Sub
+    ''' <summary>
+    ''' Stops the Bluetooth watcher and closes the open site, with its child windows, before exit.
+    ''' </summary>
+    Private Sub MDIMain_Closing(sender As Object, e As System.ComponentModel.CancelEventArgs)
+        RemoveHandler BLEDeviceWatcher.Received, AddressOf OnAdvertisementReceived
+        BLEDeviceWatcher.Stop()
+        BtnCloseSite_Click(BtnCloseSite, Nothing)
+    End Sub
     Public Sub subSetupText()
         Me.Text = OEM.SoftwareName & " " & My.Application.Info.Version.ToString
         'toolstrip

@@ -120,7 +120,7 @@ Public Class frmAL
     End Sub
 
     Private Sub txtName_KeyPress(sender As Object, e As KeyPressEventArgs) Handles txtName.KeyPress
-        e.Handled = fnCheckNameBoxKeypress(e.KeyChar)
+        e.Handled = fnCheckNameBoxKeypress(Asc(e.KeyChar))
     End Sub
 
     Private Sub txtName_Leave(sender As Object, e As EventArgs) Handles txtName.Leave

@@ -25,7 +25,7 @@ Public Class frmNewReader
     End Sub
 
     Private Sub txtReaderName_KeyPress(sender As Object, e As KeyPressEventArgs) Handles txtReaderName.KeyPress
-        e.Handled = fnCheckNameBoxKeypress(e.KeyChar)
+        e.Handled = fnCheckNameBoxKeypress(Asc(e.KeyChar))
     End Sub
 
     Private Sub txtReaderSerial_KeyPress(sender As Object, e As KeyPressEventArgs) Handles txtReaderSerial.KeyPress
@@ -36,7 +36,7 @@ Public Class frmNewReader
     Private Sub btnAvailableReaders_Click(sender As Object, e As EventArgs) Handles btnAvailableReaders.Click
         Dim frmScanned As New frmScannedReaders(False, True, True, False, True)
 
-        If frmScanned.ShowDialog = Windows.Forms.DialogResult.OK Then
+        If frmScanned.ShowDialog = System.Windows.Forms.DialogResult.OK Then
             Me.txtReaderSerial.Text = frmScanned.ReaderID
         End If
     End Sub
@@ -46,7 +46,7 @@ Public Class frmNewReader
     ''' characters.
     ''' </summary>
     Private Sub txtPassword_KeyPress(sender As Object, e As KeyPressEventArgs) Handles txtPairingKey.KeyPress, txtPassword.KeyPress
-        e.Handled = fnCheckPairingKeyKeypress(e.KeyChar)
+        e.Handled = fnCheckPairingKeyKeypress(Asc(e.KeyChar))
     End Sub
 
     Private Sub btnHelp_Click(sender As Object, e As EventArgs) Handles btnHelp.Click
@@ -95,7 +95,7 @@ Public Class frmNewReader
 
         ' Setting DialogResult closes the dialog with OK. btnSave sets no DialogResult of its own,
         ' so each failed check above leaves the dialog open.
-        Me.DialogResult = Windows.Forms.DialogResult.OK
+        Me.DialogResult = System.Windows.Forms.DialogResult.OK
     End Sub
 
 End Class

@@ -98,11 +98,11 @@ Public Class frmOpenSite
         ' list empty.
         If ListSites.Items.Count = 0 Then Exit Sub
         SiteNameToOpen = ListSites.Text
-        Me.DialogResult = Windows.Forms.DialogResult.OK
+        Me.DialogResult = System.Windows.Forms.DialogResult.OK
     End Sub
 
     Private Sub btnExit_Click(sender As System.Object, e As System.EventArgs) Handles btnExit.Click
-        Me.DialogResult = Windows.Forms.DialogResult.Cancel
+        Me.DialogResult = System.Windows.Forms.DialogResult.Cancel
     End Sub
 
 End Class

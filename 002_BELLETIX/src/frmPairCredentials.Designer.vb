@@ -203,15 +203,15 @@ Partial Class frmPairCredentials
 
     End Sub
 
-    Friend WithEvents TableLayoutPanel1 As Windows.Forms.TableLayoutPanel
-    Friend WithEvents lblPairingKey As Windows.Forms.Label
-    Friend WithEvents lblPairInstruction As Windows.Forms.Label
-    Friend WithEvents txtPairingKey As Windows.Forms.TextBox
-    Friend WithEvents txtPassword As Windows.Forms.TextBox
-    Friend WithEvents lblAdminPassword As Windows.Forms.Label
-    Friend WithEvents lblKeyChars As Windows.Forms.Label
-    Friend WithEvents lblAdminPasswordChars As Windows.Forms.Label
-    Friend WithEvents FlowLayoutPanel1 As Windows.Forms.FlowLayoutPanel
-    Friend WithEvents btnPair As Windows.Forms.Button
-    Friend WithEvents btnCancel As Windows.Forms.Button
+    Friend WithEvents TableLayoutPanel1 As System.Windows.Forms.TableLayoutPanel
+    Friend WithEvents lblPairingKey As System.Windows.Forms.Label
+    Friend WithEvents lblPairInstruction As System.Windows.Forms.Label
+    Friend WithEvents txtPairingKey As System.Windows.Forms.TextBox
+    Friend WithEvents txtPassword As System.Windows.Forms.TextBox
+    Friend WithEvents lblAdminPassword As System.Windows.Forms.Label
+    Friend WithEvents lblKeyChars As System.Windows.Forms.Label
+    Friend WithEvents lblAdminPasswordChars As System.Windows.Forms.Label
+    Friend WithEvents FlowLayoutPanel1 As System.Windows.Forms.FlowLayoutPanel
+    Friend WithEvents btnPair As System.Windows.Forms.Button
+    Friend WithEvents btnCancel As System.Windows.Forms.Button
 End Class

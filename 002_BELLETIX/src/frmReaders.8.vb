@@ -85,18 +85,16 @@ Partial Public Class frmReaders
             ' The result codes are 14 for no reply in time, 13 for a reply to another command, and
             ' 7 for an exception; otherwise the reader's status byte is returned.
             If RxStatus <> 2 Then
-                SetHolidays = 14
-                Exit Function
+                Return 14
             End If
 
             If ReceivedData(0) <> &H20 Then
-                SetHolidays = 13
-                Exit Function
+                Return 13
             End If
-            SetHolidays = ReceivedData(1)
+            Return ReceivedData(1)
         Catch ex As Exception
             MsgBox(MethodInfo.GetCurrentMethod.Name & ", Exception: " & ex.Message)
-            SetHolidays = 7
+            Return 7
         End Try
     End Function
 
@@ -128,18 +126,16 @@ Partial Public Class frmReaders
             tmrWait.Enabled = False
 
             If RxStatus <> 2 Then
-                SetAutoOpen = 14
-                Exit Function
+                Return 14
             End If
 
             If ReceivedData(0) <> &H24 Then
-                SetAutoOpen = 13
-                Exit Function
+                Return 13
             End If
-            SetAutoOpen = ReceivedData(1)
+            Return ReceivedData(1)
         Catch ex As Exception
             MsgBox(MethodInfo.GetCurrentMethod.Name & ", Exception: " & ex.Message)
-            SetAutoOpen = 7
+            Return 7
         End Try
     End Function
 
@@ -210,18 +206,16 @@ Partial Public Class frmReaders
             tmrWait.Enabled = False
 
             If RxStatus <> 2 Then
-                SetDST = 14
-                Exit Function
+                Return 14
             End If
 
             If ReceivedData(0) <> &H26 Then
-                SetDST = 13
-                Exit Function
+                Return 13
             End If
-            SetDST = ReceivedData(1)
+            Return ReceivedData(1)
         Catch ex As Exception
             MsgBox(MethodInfo.GetCurrentMethod.Name & ", Exception: " & ex.Message)
-            SetDST = 7
+            Return 7
         End Try
     End Function
 
@@ -256,18 +250,16 @@ Partial Public Class frmReaders
 
             ' A missing reply gives 251 here, not the 14 that the Set functions return.
             If RxStatus <> 2 Then
-                DeleteAllEvents = 251
-                Exit Function
+                Return 251
             End If
 
             If ReceivedData(0) <> &H22 Then
-                DeleteAllEvents = 13
-                Exit Function
+                Return 13
             End If
-            DeleteAllEvents = ReceivedData(1)
+            Return ReceivedData(1)
         Catch ex As Exception
             MsgBox(MethodInfo.GetCurrentMethod.Name & ", Exception: " & ex.Message)
-            DeleteAllEvents = 7
+            Return 7
         End Try
     End Function
 
@@ -300,18 +292,16 @@ Partial Public Class frmReaders
             tmrWait.Enabled = False
 
             If RxStatus <> 2 Then
-                Restart = 251
-                Exit Function
+                Return 251
             End If
 
             If ReceivedData(0) <> &H1D Then
-                Restart = 13
-                Exit Function
+                Return 13
             End If
-            Restart = ReceivedData(1)
+            Return ReceivedData(1)
         Catch ex As Exception
             MsgBox(MethodInfo.GetCurrentMethod.Name & ", Exception: " & ex.Message)
-            Restart = 7
+            Return 7
         End Try
     End Function
 End Class

@@ -62,7 +62,7 @@ Partial Public Class frmReaders
 
     Public Async Function SendFirmwareBlock(lines As List(Of String)) As Task(Of Integer)
         Try
-            Dim BlockSize = 7
+            Dim BlockSize As Byte = 7
             tmrWait.Interval = 5000
             MDIMain.pbMain.Maximum = lines.Count
             Dim Result As Integer

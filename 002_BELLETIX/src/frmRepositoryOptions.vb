@@ -17,7 +17,7 @@ Public Class frmRepositoryOptions
         With folderBrowser
             .SelectedPath = lblFolder.Text
             .ShowNewFolderButton = True
-            If .ShowDialog = Windows.Forms.DialogResult.OK Then
+            If .ShowDialog = System.Windows.Forms.DialogResult.OK Then
                 ' Picking the program's own Database folder is silently ignored, and the
                 ' previously shown folder stays.
                 If Not .SelectedPath = My.Application.Info.DirectoryPath & "\Database" Then

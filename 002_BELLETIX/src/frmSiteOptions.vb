@@ -6,7 +6,7 @@ Public Class frmSiteOptions
 
         ' Add any initialization after the InitializeComponent() call.
         Call subSetupText()
-        If CByte(dtSistem.Rows.Find("DefaultCard")("Value1")) = enumCardType.EM4100 Then
+        If CByte(dtSistem.Rows.Find("DefaultCard")("Value1")) = CardTypes.EM4100 Then
             rbEM4100.Checked = True
         Else
             rbHID.Checked = True
@@ -58,7 +58,7 @@ Public Class frmSiteOptions
 
     Private Sub btnSave_Click(sender As Object, e As EventArgs) Handles btnSave.Click
         Me.Cursor = Cursors.WaitCursor
-        dtSistem.Rows.Find("DefaultCard")("Value1") = If(rbEM4100.Checked = True, CType(enumCardType.EM4100, Byte).ToString, CType(enumCardType.HID, Byte).ToString)
+        dtSistem.Rows.Find("DefaultCard")("Value1") = If(rbEM4100.Checked = True, CType(CardTypes.EM4100, Byte).ToString, CType(CardTypes.HID, Byte).ToString)
 
         dtSistem.Rows.Find("Detail1")("Value1") = txtUserDetail1.Text
         dtSistem.Rows.Find("Detail2")("Value1") = txtUserDetail2.Text

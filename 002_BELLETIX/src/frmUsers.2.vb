@@ -195,7 +195,7 @@ Partial Public Class frmUsers
     ''' <summary>
     ''' This value is drawn once per form instance and lies between 0 and 10000.
     ''' </summary>
-    ReadOnly Property RandomNumber As Integer = CInt(Math.Ceiling(Rnd() * 10000))
+    Property RandomNumber As Integer = CInt(Math.Ceiling(Rnd() * 10000))
 
     Dim LoggedToDevice As Boolean = False
 End Class

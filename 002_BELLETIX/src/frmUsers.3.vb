@@ -81,7 +81,7 @@ Partial Public Class frmUsers
 
 #Region "TextBox"
     Private Sub txtName_KeyPress(sender As Object, e As KeyPressEventArgs) Handles txtName.KeyPress
-        e.Handled = fnCheckNameBoxKeypress(e.KeyChar)
+        e.Handled = fnCheckNameBoxKeypress(Asc(e.KeyChar))
     End Sub
     Private Sub txtName_Leave(sender As Object, e As EventArgs) Handles txtName.Leave
         ' Quotes are doubled so the name stays one literal in the DataTable filter, and the

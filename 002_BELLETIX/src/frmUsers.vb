@@ -68,32 +68,10 @@ Partial Public Class frmUsers
     Friend WithEvents TableLayoutPanel3 As TableLayoutPanel
 
     ''' <summary>
-    ''' ReadOnly fixes only the reference, which can be set only in an initializer or a constructor.
-    ''' The list's contents can still change.
-    ''' </summary>
-    ReadOnly listCheckBT As List(Of CheckBox)
-    ''' <summary>
     ''' Friend, so code elsewhere in the assembly can read or set the row this form works on.
     ''' </summary>
     Friend rowUser As DataRow
-    ''' <summary>
-    ''' The reverse maps must stay exact inverses of dicActions1 and dicActions2 for a lookup by
-    ''' text to return the same byte. A Dictionary key must be unique, so two actions sharing one
-    ''' text cannot both be added to a reverse map.
-    ''' </summary>
-    ReadOnly dicActions1 As Dictionary(Of Byte, String)
-    ReadOnly dicActions2 As Dictionary(Of Byte, String)
-    ReadOnly dicActions1Reverse As Dictionary(Of String, Byte)
-    ReadOnly dicActions2Reverse As Dictionary(Of String, Byte)
 
-#Region "Biometry"
-    ''' <summary>
-    ''' ReadOnly fixes only the list references. Labels and text boxes can still be added to or
-    ''' removed from them.
-    ''' </summary>
-    ReadOnly listDetails As List(Of Label)
-    ReadOnly listDetailsText As List(Of TextBox)
-#End Region
 #Region "Legic reader variables"
     Private USBReader As Reader
 #Region "Bluetooth reader variables"
@@ -102,15 +80,6 @@ Partial Public Class frmUsers
 
     ''' <summary>Variable that represent services for bluetooth device</summary>
     Private SelectedService As GattDeviceService
-
-    ''' <summary>Bluetooth service GUID that keep read characteristic</summary>
-    Private ServiceGUID As Guid
-
-    ''' <summary>Bluetooth read characteristic GUID</summary>
-    Private ReadGUID As Guid
-
-    ''' <summary>Bluetooth write characteristic GUID</summary>
-    Private WriteGUID As Guid
 
     ''' <summary>Reader characteristic that will be used to read date from the bluetooth device</summary>
     Private ReadCharacteristic As GattCharacteristic
@@ -126,9 +95,6 @@ Partial Public Class frmUsers
 
     ''' <summary>Pairing key that was used to pair with the device</summary>
     Private PairingKey As Byte()
-
-    ''' <summary>Random number that was used as a seed to create a session key</summary>
-    Private RandomNumber As Integer
 
     ''' <summary>Reader password. Should be defined in the configuration reader software.</summary>
     Private ReaderPassword As String

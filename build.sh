@@ -1,0 +1,18 @@
+#!/usr/bin/env bash
+# Builds every part and runs all tests under Mono (inside xvfb-run when there is no display).
+# Arguments are passed on to the xunit console runner (e.g. -method or -class to pick tests).
+set -euo pipefail
+cd "$(dirname "$0")"
+export MONO_IOMAP=all
+dotnet build tests/Tests.vbproj -nologo -v q
+runner=~/.nuget/packages/xunit.runner.console/2.9.3/tools/net472/xunit.console.exe
+run() { if [ -n "${DISPLAY:-}" ]; then "$@"; else xvfb-run -a "$@"; fi; }
+rc=0
+run mono "$runner" tests/bin/Debug/net48/Tests.dll -parallel none -xml tests/bin/results.xml "$@" || rc=$?
+python3 - <<'PY' || true
+import xml.etree.ElementTree as E
+a = E.parse('tests/bin/results.xml').getroot().find('assembly')
+n = lambda k: int(a.get(k) or 0)
+print(f"{n('total') - n('failed') - n('errors') - n('skipped')} passed, {n('failed') + n('errors')} failed, {n('skipped')} skipped")
+PY
+exit $rc
