@@ -5,10 +5,13 @@ set -euo pipefail
 cd "$(dirname "$0")"
 export MONO_IOMAP=all
 dotnet build tests/Tests.vbproj -nologo -v q
-runner=~/.nuget/packages/xunit.runner.console/2.9.3/tools/net472/xunit.console.exe
+# The runner is copied next to the tests so that the program's own folder (My.Application.Info.DirectoryPath,
+# taken from the entry assembly) is the one that holds BELLETIX.exe, OEM\ and Database\.
+cp ~/.nuget/packages/xunit.runner.console/2.9.3/tools/net472/xunit* tests/bin/Debug/net48/
+runner=tests/bin/Debug/net48/xunit.console.exe
 run() { if [ -n "${DISPLAY:-}" ]; then "$@"; else xvfb-run -a "$@"; fi; }
 rc=0
-run mono "$runner" tests/bin/Debug/net48/Tests.dll -parallel none -xml tests/bin/results.xml "$@" || rc=$?
+run mono "$runner" tests/bin/Debug/net48/Tests.dll -parallel none -noshadow -noappdomain -xml tests/bin/results.xml "$@" || rc=$?
 python3 - <<'PY' || true
 import xml.etree.ElementTree as E
 a = E.parse('tests/bin/results.xml').getroot().find('assembly')

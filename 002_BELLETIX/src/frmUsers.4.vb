@@ -72,7 +72,7 @@ Partial Public Class frmUsers
     ''' 248x296 becomes 124x148 and 620x148 becomes 124x30. Smaller photos are copied at their own
     ''' size and never enlarged.
     ''' </summary>
-    Private Sub subInsertImageToUser(bm As Image)
+    Friend Sub subInsertImageToUser(bm As Image)
 
         Try
             Dim k As Double
