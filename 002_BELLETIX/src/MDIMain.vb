@@ -418,10 +418,10 @@ Public Class MDIMain
             If rssi < watcher.SignalStrengthFilter.OutOfRangeThresholdInDBm Then
                 listWatchedReaders.RemoveAll(Function(x) x = eventArgs.BluetoothAddress)
                 For Each olv As frmReaders In MdiChildren.OfType(Of frmReaders)()
-                    ' Serial must hold the address as Hex gives it: upper case with no leading
-                    ' zeros. Only the first frmReaders child is checked, since btnReaders_Click
+                    ' Serial holds the address as 12 upper-case hex digits. Only the first
+                    ' frmReaders child is checked, since btnReaders_Click
                     ' reuses a single instance.
-                    If olv.rowReader Is Nothing OrElse olv.rowReader("Serial").ToString <> Hex(eventArgs.BluetoothAddress) Then Exit For
+                    If olv.rowReader Is Nothing OrElse olv.rowReader("Serial").ToString <> Hex(eventArgs.BluetoothAddress).PadLeft(12, "0"c) Then Exit For
                     olv.Invoke(Sub()
                                    olv.flpBLEButtons.Enabled = False
                                    olv.btnActivateDoor1.Enabled = False
@@ -437,7 +437,7 @@ Public Class MDIMain
                 If Not listWatchedReaders.Contains(eventArgs.BluetoothAddress) Then
                     listWatchedReaders.Add(eventArgs.BluetoothAddress)
                     For Each olv As frmReaders In MdiChildren.OfType(Of frmReaders)()
-                        If olv.rowReader Is Nothing OrElse olv.rowReader("Serial").ToString <> Hex(eventArgs.BluetoothAddress) Then Exit For
+                        If olv.rowReader Is Nothing OrElse olv.rowReader("Serial").ToString <> Hex(eventArgs.BluetoothAddress).PadLeft(12, "0"c) Then Exit For
                         olv.Invoke(Sub()
                                        olv.flpBLEButtons.Enabled = True
                                        olv.btnActivateDoor1.Enabled = True
@@ -459,7 +459,7 @@ Public Class MDIMain
                 For Each r As DataGridViewRow In objForm.dgvReaders.Rows
                     ' Only the first matching row is updated, and Exit Sub also ends the search
                     ' across any other scanner forms.
-                    If r.Cells("colID").Value.ToString = Hex(eventArgs.BluetoothAddress) Then r.Cells("colSignal").Value = eventArgs.RawSignalStrengthInDBm.ToString : Exit Sub
+                    If r.Cells("colID").Value.ToString = Hex(eventArgs.BluetoothAddress).PadLeft(12, "0"c) Then r.Cells("colSignal").Value = eventArgs.RawSignalStrengthInDBm.ToString : Exit Sub
                 Next
             Next
         Catch

@@ -165,7 +165,10 @@ Public Class frmAL
     End Sub
 
     Private Sub btnSave_Click(sender As Object, e As EventArgs) Handles btnSave.Click
-        If rowAL IsNot Nothing Then
+        ' The administrator level (RedBr 1) is shown read-only and is never written, as in Delete.
+        If rowAL IsNot Nothing AndAlso CInt(rowAL("RedBr")) <> 1 Then
+            ' A relay check box still being edited holds its new value only in the editing cell.
+            dgvReaders.EndEdit()
             ' The name must not be empty and must differ from every other level's name. The
             ' current row is left out by its RedBr, and single quotes are doubled so the Select
             ' filter stays valid.
@@ -224,7 +227,6 @@ Public Class frmAL
                     ' can test each one with And.
                     If r.Cells("colRelay1").Value Then i += 21
                     If r.Cells("colRelay2").Value Then i += 42
-                    If i > 0 Then list.Add(r.Cells("colReadersRedBr").Value.ToString & "|" & i.ToString)
 
                     'u svaki slučaj spremi svakog da se nadje u dbase
                     list.Add(r.Cells("colReadersRedBr").Value.ToString & "|" & i.ToString)
@@ -281,7 +283,10 @@ Public Class frmAL
                 ' new row must come last in Select() order. Adding it to dgvAL raises
                 ' dgvAL_RowsAdded, which selects it and refreshes the details.
                 rowAL = dtAL.Select().Last
-                dgvAL.Rows.Add(rowAL("Name").ToString, rowAL("RedBr").ToString)
+                Dim newIndex As Integer = dgvAL.Rows.Add(rowAL("Name").ToString, rowAL("RedBr").ToString)
+                ' Selecting a cell does not move CurrentRow, which Save and Delete use; making the
+                ' new row current also runs dgvAL_RowEnter, which enables the controls for it.
+                dgvAL.CurrentCell = dgvAL(colALName.Index, newIndex)
 
 
             Catch ex As Exception
@@ -321,10 +326,14 @@ Public Class frmAL
     End Sub
 
     Sub SelectFirstAL()
-        ' At least one row must be in dgvAL, since row 0 is read directly.
+        ' At least one row must be in dgvAL, since row 0 is read directly. Row 0 is made the
+        ' current row (not only selected), because Save and Delete use CurrentRow.
+        dgvAL.CurrentCell = dgvAL(colALName.Index, 0)
         dgvAL.Item(colALName.Index, 0).Selected = True
         rowAL = dtAL.Rows.Find(CInt(dgvAL(colRedBr.Index, 0).Value))
         RefreshDetails()
+        ' Row 0 is the administrator level, which stays read-only (as in dgvAL_RowEnter).
+        EnableControls(rowAL Is Nothing OrElse CInt(rowAL("RedBr")) <> 1)
     End Sub
 
     Sub RefreshDetails()

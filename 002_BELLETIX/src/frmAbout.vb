@@ -8,7 +8,7 @@ Public Class frmAbout
         InitializeComponent()
         Me.Text = My.Resources.About & " " & OEM.SoftwareName
         ' A missing logo file throws here, so the dialog cannot be created.
-        PictureSoftwareLogo.BackgroundImage = Image.FromFile(My.Application.Info.DirectoryPath & "\OEM\Logo500x300.png")
+        PictureSoftwareLogo.BackgroundImage = Image.FromStream(New IO.MemoryStream(IO.File.ReadAllBytes(My.Application.Info.DirectoryPath & "\OEM\Logo500x300.png")))
         lblVersionX.Text = My.Resources.VersionX
         lblCompanyX.Text = My.Resources.Company
         lblCompanyWebX.Text = My.Resources.CompanyWeb

@@ -25,7 +25,7 @@ Public Class frmDownload
     Private Sub frmUpdate_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         fswRepositary.Path = SyncOptions.Folder
 
-        fswLocal.Path = LocalDBPath
+        fswLocal.Path = Path.GetFullPath(LocalDBPath)
         ' The grid is filled before watcher events are switched on, so the first load does not
         ' trigger extra refreshes.
         subRefresh()
@@ -40,10 +40,8 @@ Public Class frmDownload
             Dim fileNames As String() = IO.Directory.GetFiles(SyncOptions.Folder, "*.zip", SearchOption.TopDirectoryOnly)
 
             If fileNames.Count > 0 Then
-                Dim filePath As String()
                 For i = 0 To fileNames.Count - 1
-                    filePath = Strings.Split(fileNames(i), "\")
-                    fileNames(i) = filePath.Last
+                    fileNames(i) = Path.GetFileName(fileNames(i))
                     ' Drops the ".zip" extension, for example "Site1.zip" becomes "Site1".
                     fileNames(i) = Strings.Left(fileNames(i), fileNames(i).Length - 4)
                 Next
@@ -76,7 +74,7 @@ Public Class frmDownload
         End If
         Cursor = Cursors.WaitCursor
         Try
-            If e.ColumnIndex <> colUpdate.Index Then
+            If e.ColumnIndex <> colUpdate.Index OrElse e.RowIndex < 0 Then
                 Cursor = Cursors.Default
                 Exit Sub
             End If

@@ -185,8 +185,9 @@ Public Class frmHolidays
             options.ExcelVersion = ExcelVersion.Excel2007
             Dim engine As ExcelEngine = dgHolidays.ExportToExcel(dgHolidays.View, options)
             Dim workbook As IWorkbook = engine.Excel.Workbooks(0)
-            ' Applies to the first worksheet column of the export.
-            workbook.ActiveSheet.Columns(0).NumberFormat = "yyyy.MM.dd HH:mm:ss ddd"
+            ' Applies to the Start and Stop columns of the export.
+            workbook.ActiveSheet.Columns(3).NumberFormat = "yyyy.MM.dd HH:mm:ss ddd"
+            workbook.ActiveSheet.Columns(4).NumberFormat = "yyyy.MM.dd HH:mm:ss ddd"
             Dim saveFileDialog As SaveFileDialog = New SaveFileDialog
             ' Defaults to the second filter entry, the xlsx choice.
             saveFileDialog.FilterIndex = 2
@@ -272,6 +273,7 @@ Public Class frmHolidays
         pdfviewer.Load(ms)
         'Invoking the Printing UI in Windows Forms PdfViewer.
         Dim print As PrintDialog = New PrintDialog()
+        print.Document = pdfviewer.PrintDocument
         Dim pageCount = pdfviewer.PageCount
         print.AllowPrintToFile = True
         print.AllowSomePages = True
@@ -281,7 +283,6 @@ Public Class frmHolidays
         print.PrinterSettings.MaximumPage = pageCount
         print.PrinterSettings.MinimumPage = 1
         If print.ShowDialog() = DialogResult.OK Then
-            print.Document = pdfviewer.PrintDocument
             print.Document.Print()
         End If
 

@@ -71,7 +71,8 @@ Public Class frmOpenSite
     End Sub
 
     Private Sub btnAddSite_Click(sender As System.Object, e As System.EventArgs) Handles btnAddSite.Click
-        Dim NewSiteName As String
+        Dim NewSiteName As String = ""
+        Dim Created As Boolean = False
         Try
             NewSiteName = InputBox(My.Resources.EnterNewSiteName)
             If NewSiteName.Length = 0 Then Exit Sub
@@ -81,16 +82,14 @@ Public Class frmOpenSite
                 Exit Sub
             End If
 
-            If CreateNewAccessSite(NewSiteName) = True Then
-                ListSites.Items.Add(NewSiteName)
-                ListSites.Text = NewSiteName
-            End If
+            Created = CreateNewAccessSite(NewSiteName)
         Catch ex As Exception
             MsgBox(System.Reflection.MethodBase.GetCurrentMethod().Name & ", Exception: ," & ex.Message)
         End Try
-        ' This reloads the list from disk even after a cancel or error, so the selection returns
-        ' to the first sorted name.
+        ' This reloads the list from disk, which selects the first sorted name; a new site is then
+        ' selected, ready to open.
         subShowSites()
+        If Created Then ListSites.SelectedItem = NewSiteName
     End Sub
 
     Private Sub btnOpen_Click(sender As Object, e As System.EventArgs) Handles btnOpen.Click

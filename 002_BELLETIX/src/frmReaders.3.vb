@@ -35,7 +35,7 @@ Partial Public Class frmReaders
                 recData.AddRange(reader)
                 ' The length is read only at frame start, so the first notification must hold at
                 ' least 3 bytes. Otherwise the index throws and the Catch resets the status to 0.
-                If RxStatus = 0 Then iLength = recData(1) + (recData(2) << 8)
+                If RxStatus = 0 Then iLength = recData(1) + (CInt(recData(2)) << 8)
                 ' A frame is one type byte, a little-endian 16-bit payload length in bytes 1-2,
                 ' the payload from index 3, then one checksum byte. With bytes 1-2 = 0x10, 0x00
                 ' the length is 16, so the frame is complete at 20 bytes and the checksum sits at

@@ -267,6 +267,7 @@ Public Class frmReports
 
         ' Declares and Initializes the PrintDialog control
         Dim pDialog As PrintDialog = New PrintDialog()
+        pDialog.Document = pdfViewer.PrintDocument
         Dim pageCount As Integer = pdfViewer.PageCount
         pDialog.AllowPrintToFile = True
         pDialog.AllowSomePages = True
@@ -276,7 +277,6 @@ Public Class frmReports
         pDialog.PrinterSettings.MaximumPage = pageCount
         pDialog.PrinterSettings.MinimumPage = 1
         If pDialog.ShowDialog() = DialogResult.OK Then
-            pDialog.Document = pdfViewer.PrintDocument
             ' Invoke the Print method for PDF Viewer Control
             pDialog.Document.Print()
         End If

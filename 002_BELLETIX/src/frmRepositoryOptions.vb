@@ -20,7 +20,7 @@ Public Class frmRepositoryOptions
             If .ShowDialog = System.Windows.Forms.DialogResult.OK Then
                 ' Picking the program's own Database folder is silently ignored, and the
                 ' previously shown folder stays.
-                If Not .SelectedPath = My.Application.Info.DirectoryPath & "\Database" Then
+                If Not IO.Path.GetFullPath(.SelectedPath & "\") = IO.Path.GetFullPath(SitesFolderSlash) Then
                     lblFolder.Text = .SelectedPath
                 End If
             End If

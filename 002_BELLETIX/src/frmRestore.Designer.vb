@@ -118,6 +118,7 @@ Partial Class frmRestore
         '
         Me.colRestore.AutoSizeMode = System.Windows.Forms.DataGridViewAutoSizeColumnMode.AllCells
         Me.colRestore.HeaderText = ""
+        Me.colRestore.MinimumWidth = 100
         Me.colRestore.Name = "colRestore"
         Me.colRestore.Width = 5
         '

@@ -28,7 +28,7 @@ Public Class frmRestore
                 FullNamesList = IO.Directory.GetFiles(RepositoryBackupFolder, "*.accdb", IO.SearchOption.TopDirectoryOnly)
                 If FullNamesList.Count > 0 Then
                     For i = 0 To FullNamesList.Count - 1
-                        FullNamesList(i) = Split(FullNamesList(i), "\").Last
+                        FullNamesList(i) = IO.Path.GetFileName(FullNamesList(i))
                         ' Only names ending in a space and a "####.##.## ##.##.##" stamp count;
                         ' other files are not listed.
                         If FullNamesList(i) Like "* ####.##.## ##.##.##.accdb" Then

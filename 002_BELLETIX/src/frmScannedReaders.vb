@@ -39,9 +39,8 @@ Public Class frmScannedReaders
         dgvReaders.Rows.Clear()
         If ShowOffline Then
             For Each SerialID As ULong In listAllWatchedReaders
-                ' Hex gives uppercase text without leading zeros (255 becomes "FF"), and the
-                ' Serial lookup compares against this form.
-                Dim Serial As String = Hex(SerialID)
+                ' The serial is 12 upper-case hex digits, as the Serial lookup compares it.
+                Dim Serial As String = Hex(SerialID).PadLeft(12, "0"c)
                 ' The all-readers list includes offline ones; only membership in
                 ' listWatchedReaders counts as online.
                 Dim Online As Boolean = listWatchedReaders.Contains(SerialID)
@@ -67,7 +66,7 @@ Public Class frmScannedReaders
         Else
             ' This branch lists only online readers, so Online is always True.
             For Each SerialID As ULong In listWatchedReaders
-                Dim Serial As String = Hex(SerialID)
+                Dim Serial As String = Hex(SerialID).PadLeft(12, "0"c)
 
 
                 Dim drDevice As DataRow = Nothing

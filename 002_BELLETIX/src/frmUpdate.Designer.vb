@@ -42,21 +42,22 @@ Partial Class frmUpdate
         Me.btnDownload.Enabled = False
         Me.btnDownload.Location = New System.Drawing.Point(124, 75)
         Me.btnDownload.Name = "btnDownload"
-        Me.btnDownload.Size = New System.Drawing.Size(75, 25)
+        Me.btnDownload.Size = New System.Drawing.Size(100, 25)
         Me.btnDownload.TabIndex = 0
         '
         'btnClose
         '
         Me.btnClose.DialogResult = System.Windows.Forms.DialogResult.Cancel
-        Me.btnClose.Location = New System.Drawing.Point(205, 75)
+        Me.btnClose.Location = New System.Drawing.Point(230, 75)
         Me.btnClose.Name = "btnClose"
-        Me.btnClose.Size = New System.Drawing.Size(75, 25)
+        Me.btnClose.Size = New System.Drawing.Size(100, 25)
         Me.btnClose.TabIndex = 1
         '
         'frmUpdate
         '
         Me.CancelButton = Me.btnClose
-        Me.ClientSize = New System.Drawing.Size(294, 112)
+        Me.AutoSize = True
+        Me.ClientSize = New System.Drawing.Size(342, 112)
         Me.Controls.Add(Me.lblInstalled)
         Me.Controls.Add(Me.lblAvailable)
         Me.Controls.Add(Me.btnDownload)

@@ -27,7 +27,7 @@ Public Class frmUpload
       Dim acc As String() = Directory.GetFiles(LocalDBPath, "*.accdb", SearchOption.TopDirectoryOnly)
       If acc.Count > 0 Then
         For i As Integer = 0 To acc.Count - 1
-          acc(i) = Split(acc(i), "\").Last
+          acc(i) = Path.GetFileName(acc(i))
           ' Drops the six-character ".accdb" extension, e.g. "North.accdb" becomes "North".
           acc(i) = Strings.Left(acc(i), acc(i).Length - 6)
         Next

@@ -388,7 +388,7 @@ Partial Public Class frmUsers
             ' Detail5 keep their values.
             rowUser("Name") = String.Format("U{0}", rowUser("RedBr"))
             rowUser("Enabled") = False
-            rowUser("ValidFrom") = Now
+            rowUser("ValidFrom") = New Date(Now.Ticks)
             rowUser("ValidTo") = New Date(2099, 1, 1)
             rowUser("AL") = 1
             rowUser("Foto") = DBNull.Value
@@ -465,9 +465,9 @@ Partial Public Class frmUsers
         Return New Decimal(values)
     End Function
     Sub EnrollFingerFromUSB(ByVal finger As Integer)
-        ' Disabled while the reader works so that a second click cannot start another enrollment.
-        ' The empty Catch still lets it be re-enabled.
-        dgvFingers.Enabled = False
+        ' Disabled while the reader works so that neither a second click nor another user can be
+        ' chosen meanwhile. The empty Catch still lets it be re-enabled.
+        tlpMain.Enabled = False
 
 
         Try
@@ -487,7 +487,7 @@ Partial Public Class frmUsers
         Catch
 
         End Try
-        dgvFingers.Enabled = True
+        tlpMain.Enabled = True
 
     End Sub
 #End Region

@@ -82,7 +82,7 @@ Partial Public Class frmUsers
                 k = bm.Height / 148
                 w = bm.Width / k
                 k = 148
-                If bm.Width > 124 Then
+                If w > 124 Then
                     w = bm.Width / 124
                     k = bm.Height / w
                     w = 124
@@ -230,7 +230,7 @@ Partial Public Class frmUsers
             MsgBox(My.Resources.PairingKeyInvalid)
             Exit Sub
         End If
-        dgvFingers.Enabled = False
+        tlpMain.Enabled = False
         Cursor = Cursors.WaitCursor
         Try
             Dim errBle As Integer
@@ -267,7 +267,7 @@ Partial Public Class frmUsers
             Disconnect()
             MsgBox(MethodBase.GetCurrentMethod().Name & ", Exception: ," & ex.Message)
         End Try
-        dgvFingers.Enabled = True
+        tlpMain.Enabled = True
         Cursor = Cursors.Default
     End Sub
 

@@ -65,9 +65,10 @@ Module modDatabase
             dtAL.PrimaryKey = {dtAL.Columns("RedBr")}
             ' Row 1 is the starter "Unlimited" record from CreateNewAccessSite, the first
             ' AUTOINCREMENT value. If that row is missing, Find returns Nothing, the assignment
-            ' throws, and the function returns False. Setting the localized name marks the row
-            ' Modified, so the next update writes this name to the file.
+            ' throws, and the function returns False. The localized name is for display only:
+            ' AcceptChanges keeps the row unchanged, so no later update writes it to the file.
             dtAL.Rows.Find(1)("Name") = My.Resources.Resources.Unlimited
+            dtAL.Rows.Find(1).AcceptChanges()
             Return True
 
         Catch ex As Exception
@@ -223,7 +224,7 @@ Module modDatabase
             ' Only an UpdateCommand is set. Holiday rows are the 24 fixed rows created with the
             ' site, and they are edited in place, never added or deleted here.
             daHolidays.UpdateCommand = New OleDbCommand("UPDATE Holidays SET Name = ?, Enabled = ?, Start = ?, Stop = ? WHERE RedBr = ?", dbConnection)
-            daHolidays.UpdateCommand.Parameters.Add("@Name", OleDbType.VarWChar, 40, "Name")
+            daHolidays.UpdateCommand.Parameters.Add("@Name", OleDbType.VarWChar, 50, "Name")
             daHolidays.UpdateCommand.Parameters.Add("@Enabled", OleDbType.UnsignedTinyInt, 1, "Enabled")
             daHolidays.UpdateCommand.Parameters.Add("@Start", OleDbType.Date, 8, "Start")
             daHolidays.UpdateCommand.Parameters.Add("@Stop", OleDbType.Date, 8, "Stop")

@@ -8,7 +8,7 @@
 '                     Bluetooth address (= the reader serial), RSSI the signal strength in dBm
 '                     (default -60), TYPE the reader type code (default 70).
 '                     Example: BIOBLUE_READERS=A1B2C3D4E5F6:-60,112233445566:-75:71
-'   In-process (tests): StandInReaders.Add / Remove / Find / Reset, and the reader's properties
+'   In-process (tests): StandInReaders.Add / Remove / Reset, and the reader's properties
 '                     (Rssi, Advertising, PairingKey, AdminPassword, PresentedCard, ...).
 ' What a scan finds:
 '   BIOBLUE_CARD      the card number (decimal) held to every reader; a card scan returns it.
@@ -108,10 +108,6 @@ Namespace Global.BioBlueStandIn
         Public ReadOnly Property Relay2Action As Byte
         ''' <summary>modConstants.EntryCredentialType: 0 app, 1-10 finger, 11 card, 12 PIN.</summary>
         Public ReadOnly Property AccessType As Byte
-        Public Overrides Function ToString() As String
-            Return String.Format("{0:yyyy-MM-dd HH:mm:ss} {1} user {2} relay1 {3} relay2 {4} access {5}",
-                                 Time, CType(Code, StandInEventCode), User, Relay1Action, Relay2Action, AccessType)
-        End Function
     End Class
 
     ''' <summary>A user as uploaded to the reader (command 1E), with its finger templates (28).</summary>
@@ -237,10 +233,6 @@ Namespace Global.BioBlueStandIn
             End SyncLock
         End Function
 
-        Public Shared Function Find(serial As String) As StandInReader
-            Return Find(ParseAddress(serial))
-        End Function
-
         ''' <summary>Drops every reader; the next use reads BIOBLUE_READERS again.</summary>
         Public Shared Sub Reset()
             Dim old As List(Of StandInReader)
@@ -357,7 +349,7 @@ Namespace Global.BioBlueStandIn
             SetTime = &H16
             ''' <summary>Reply: sec min hour day month year-2000 dayOfWeek.</summary>
             GetTime = &H17
-            ''' <summary>Reply: users(2) fingers(2) pins(2) cards(2).</summary>
+            ''' <summary>Reply: enabled users(2) fingers(2) pins(2) cards(2).</summary>
             GetMemoryStatus = &H18
             ''' <summary>the new admin password, 8 characters.</summary>
             ChangePassword = &H19
@@ -476,24 +468,6 @@ Namespace Global.BioBlueStandIn
             End Get
         End Property
 
-        ''' <summary>Open connections.</summary>
-        Public ReadOnly Property ConnectionCount As Integer
-            Get
-                SyncLock gate
-                    Return links.Count
-                End SyncLock
-            End Get
-        End Property
-
-        ''' <summary>True while at least one connection is logged in.</summary>
-        Public ReadOnly Property LoggedIn As Boolean
-            Get
-                SyncLock gate
-                    Return links.Any(Function(l) l.SessionKey IsNot Nothing)
-                End SyncLock
-            End Get
-        End Property
-
         Public ReadOnly Property InUpdateMode As Boolean
             Get
                 Return DateTime.Now < updateModeUntil
@@ -505,11 +479,6 @@ Namespace Global.BioBlueStandIn
                 If relayStates(relay) = StandInRelayState.Pulsed AndAlso DateTime.Now >= pulseEnds(relay) Then relayStates(relay) = StandInRelayState.Off
                 Return relayStates(relay)
             End SyncLock
-        End Function
-
-        Public Function RelayIsOn(relay As Integer) As Boolean
-            Dim s = RelayState(relay)
-            Return s = StandInRelayState.Pulsed OrElse s = StandInRelayState.HeldOn
         End Function
 
         ''' <summary>Adds an event to the log at the reader's clock (also for tests).</summary>
@@ -743,7 +712,7 @@ Namespace Global.BioBlueStandIn
 
                 Case CommandCodes.GetMemoryStatus
                     Dim u = Users
-                    Return Reply(cmd, StatusOK, UShortBytes(u.Count).Concat(UShortBytes(u.Sum(Function(x) x.Fingers.Count))).
+                    Return Reply(cmd, StatusOK, UShortBytes(u.Where(Function(x) x.Enabled).Count()).Concat(UShortBytes(u.Sum(Function(x) x.Fingers.Count))).
                                  Concat(UShortBytes(u.Where(Function(x) x.Pin <> "").Count())).Concat(UShortBytes(u.Where(Function(x) x.HasCard).Count())).ToArray())
 
                 Case CommandCodes.ChangePassword
@@ -911,7 +880,6 @@ Namespace Global.BioBlueStandIn
                         If image.Length <> expectedLength OrElse Checksum(image) <> header(6) Then Return Reply(cmd, StatusFirmwareInvalid)
                         FirmwareMajor = header(0)
                         FirmwareMinor = header(1)
-                        _FirmwareImage = image
                         updateModeUntil = DateTime.MinValue
                         eventLog.Add(New StandInEvent(Clock, StandInEventCode.Power, 0, 0, 0, 0))
                         Return Reply(cmd, StatusOK)

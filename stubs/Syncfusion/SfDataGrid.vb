@@ -87,7 +87,10 @@ Namespace Global.Syncfusion.WinForms.DataGrid
         Public Function GetAutoRowHeight(rowIndex As Integer, options As RowAutoFitOptions, ByRef autoHeight As Integer) As Boolean
             Dim rows = grid.TableControl.Rows
             If rowIndex < 1 OrElse rowIndex > rows.Count Then Return False
-            autoHeight = rows(rowIndex - 1).GetPreferredHeight(rowIndex - 1, DataGridViewAutoSizeRowMode.AllCells, True)
+            ' Measured here: Mono's GetPreferredHeight does not wrap the text.
+            autoHeight = rows(rowIndex - 1).Cells.Cast(Of DataGridViewCell)().Where(Function(c) c.Visible).Select(Function(c) TextRenderer.MeasureText(
+                Convert.ToString(c.FormattedValue), c.InheritedStyle.Font, New Size(Math.Max(1, c.Size.Width - 1), 0),
+                If(c.InheritedStyle.WrapMode = DataGridViewTriState.True, TextFormatFlags.WordBreak Or TextFormatFlags.NoPadding, TextFormatFlags.SingleLine)).Height + 4).DefaultIfEmpty(0).Max()
             Return True
         End Function
     End Class
@@ -429,8 +432,13 @@ Namespace Global.Syncfusion.WinForms.DataGrid
             End If
         End Sub
 
-        ''' <summary>Asks QueryRowHeight for each record row (1-based) and applies handled heights.</summary>
+        ''' <summary>Sizes the auto-size columns, then asks QueryRowHeight for each record row (1-based)
+        ''' and applies handled heights.</summary>
         Private Sub ApplyRowHeights()
+            ' Mono's DataGridView does not apply a column's own AutoSizeMode (other than Fill) itself.
+            For Each c As DataGridViewColumn In TableControl.Columns
+                If c.AutoSizeMode = DataGridViewAutoSizeColumnMode.AllCells OrElse c.AutoSizeMode = DataGridViewAutoSizeColumnMode.ColumnHeader Then TableControl.AutoResizeColumn(c.Index, c.AutoSizeMode)
+            Next
             For i = 0 To TableControl.Rows.Count - 1
                 Dim row = TableControl.Rows(i)
                 Dim args As New Global.Syncfusion.WinForms.DataGrid.Events.QueryRowHeightEventArgs(i + 1, row.Height)
