@@ -28,24 +28,6 @@ Namespace Global.Windows.Devices.Bluetooth
         Uncached = 1
     End Enum
 
-    Public Enum BluetoothConnectionStatus
-        Disconnected = 0
-        Connected = 1
-    End Enum
-
-    Public Enum BluetoothError
-        Success = 0
-        RadioNotAvailable = 1
-        ResourceInUse = 2
-        DeviceNotConnected = 3
-        OtherError = 4
-        DisabledByPolicy = 5
-        NotSupported = 6
-        DisabledByUser = 7
-        ConsentRequired = 8
-        TransportNotSupported = 9
-    End Enum
-
     Public NotInheritable Class BluetoothSignalStrengthFilter
         Public Property InRangeThresholdInDBm As Short?
         Public Property OutOfRangeThresholdInDBm As Short?
@@ -87,20 +69,6 @@ Namespace Global.Windows.Devices.Bluetooth
             End Get
         End Property
 
-        Public ReadOnly Property DeviceId As String
-            Get
-                Return "BluetoothLE#BluetoothLE00:00:00:00:00:00-" & StandInReaders.FormatAddress(Link.Reader.Address)
-            End Get
-        End Property
-
-        Public ReadOnly Property ConnectionStatus As BluetoothConnectionStatus
-            Get
-                Return If(Link.IsOpen, BluetoothConnectionStatus.Connected, BluetoothConnectionStatus.Disconnected)
-            End Get
-        End Property
-
-        Public Event ConnectionStatusChanged As TypedEventHandler(Of BluetoothLEDevice, Object)
-
         Public Function GetGattServicesForUuidAsync(serviceUuid As Global.System.Guid) As IAsyncOperation(Of GenericAttributeProfile.GattDeviceServicesResult)
             Return GetGattServicesForUuidAsync(serviceUuid, BluetoothCacheMode.Cached)
         End Function
@@ -117,14 +85,9 @@ Namespace Global.Windows.Devices.Bluetooth
                 New GenericAttributeProfile.GattDeviceServicesResult(status, services))
         End Function
 
-        Public Function GetGattServicesAsync() As IAsyncOperation(Of GenericAttributeProfile.GattDeviceServicesResult)
-            Return GetGattServicesForUuidAsync(StandInReader.ServiceUuid)
-        End Function
-
         Public Sub Dispose() Implements Global.System.IDisposable.Dispose
             If Link.IsOpen Then
                 Link.Close()
-                RaiseEvent ConnectionStatusChanged(Me, Nothing)
             End If
         End Sub
     End Class
@@ -169,7 +132,6 @@ Namespace Global.Windows.Devices.Bluetooth.GenericAttributeProfile
         End Sub
         Public ReadOnly Property Status As GattCommunicationStatus
         Public ReadOnly Property Services As IReadOnlyList(Of GattDeviceService)
-        Public ReadOnly Property ProtocolError As Byte? = Nothing
     End Class
 
     Public NotInheritable Class GattCharacteristicsResult
@@ -179,24 +141,13 @@ Namespace Global.Windows.Devices.Bluetooth.GenericAttributeProfile
         End Sub
         Public ReadOnly Property Status As GattCommunicationStatus
         Public ReadOnly Property Characteristics As IReadOnlyList(Of GattCharacteristic)
-        Public ReadOnly Property ProtocolError As Byte? = Nothing
-    End Class
-
-    Public NotInheritable Class GattWriteResult
-        Friend Sub New(status As GattCommunicationStatus)
-            Me.Status = status
-        End Sub
-        Public ReadOnly Property Status As GattCommunicationStatus
-        Public ReadOnly Property ProtocolError As Byte? = Nothing
     End Class
 
     Public NotInheritable Class GattValueChangedEventArgs
         Friend Sub New(value As IBuffer)
             CharacteristicValue = value
-            Timestamp = Global.System.DateTimeOffset.Now
         End Sub
         Public ReadOnly Property CharacteristicValue As IBuffer
-        Public ReadOnly Property Timestamp As Global.System.DateTimeOffset
     End Class
 
     ''' <summary>The reader's transparent-UART service (one per connection).</summary>
@@ -242,13 +193,6 @@ Namespace Global.Windows.Devices.Bluetooth.GenericAttributeProfile
             ElseIf characteristicsByUuid.ContainsKey(characteristicUuid) Then
                 list.Add(characteristicsByUuid(characteristicUuid))
             End If
-            Return TaskAsyncOperation(Of GattCharacteristicsResult).FromResult(New GattCharacteristicsResult(status, list))
-        End Function
-
-        Public Function GetCharacteristicsAsync() As IAsyncOperation(Of GattCharacteristicsResult)
-            Dim status = If(IsUsable, GattCommunicationStatus.Success, GattCommunicationStatus.Unreachable)
-            Dim list As New List(Of GattCharacteristic)
-            If IsUsable Then list.AddRange(characteristicsByUuid.Values)
             Return TaskAsyncOperation(Of GattCharacteristicsResult).FromResult(New GattCharacteristicsResult(status, list))
         End Function
 
@@ -318,20 +262,11 @@ Namespace Global.Windows.Devices.Bluetooth.GenericAttributeProfile
             End If
             Return TaskAsyncOperation(Of GattCommunicationStatus).FromResult(status)
         End Function
-
-        Public Function WriteValueWithResultAsync(value As IBuffer) As IAsyncOperation(Of GattWriteResult)
-            Return New TaskAsyncOperation(Of GattWriteResult)(WriteValueAsync(value).AsTask().ContinueWith(Function(t) New GattWriteResult(t.Result)))
-        End Function
     End Class
 
 End Namespace
 
 Namespace Global.Windows.Devices.Bluetooth.Advertisement
-
-    Public Enum BluetoothLEScanningMode
-        Passive = 0
-        Active = 1
-    End Enum
 
     Public Enum BluetoothLEAdvertisementWatcherStatus
         Created = 0
@@ -341,17 +276,8 @@ Namespace Global.Windows.Devices.Bluetooth.Advertisement
         Aborted = 4
     End Enum
 
-    Public Enum BluetoothLEAdvertisementType
-        ConnectableUndirected = 0
-        ConnectableDirected = 1
-        ScannableUndirected = 2
-        NonConnectableUndirected = 3
-        ScanResponse = 4
-    End Enum
-
     Public NotInheritable Class BluetoothLEAdvertisement
         Public Property LocalName As String = ""
-        Public ReadOnly Property ServiceUuids As IList(Of Global.System.Guid) = New List(Of Global.System.Guid)
     End Class
 
     Public NotInheritable Class BluetoothLEAdvertisementFilter
@@ -363,20 +289,10 @@ Namespace Global.Windows.Devices.Bluetooth.Advertisement
             BluetoothAddress = address
             RawSignalStrengthInDBm = rssi
             Me.Advertisement = advertisement
-            Timestamp = Global.System.DateTimeOffset.Now
         End Sub
         Public ReadOnly Property BluetoothAddress As ULong
         Public ReadOnly Property RawSignalStrengthInDBm As Short
         Public ReadOnly Property Advertisement As BluetoothLEAdvertisement
-        Public ReadOnly Property AdvertisementType As BluetoothLEAdvertisementType = BluetoothLEAdvertisementType.ConnectableUndirected
-        Public ReadOnly Property Timestamp As Global.System.DateTimeOffset
-    End Class
-
-    Public NotInheritable Class BluetoothLEAdvertisementWatcherStoppedEventArgs
-        Friend Sub New(err As BluetoothError)
-            [Error] = err
-        End Sub
-        Public ReadOnly Property [Error] As BluetoothError
     End Class
 
     ''' <summary>
@@ -394,20 +310,11 @@ Namespace Global.Windows.Devices.Bluetooth.Advertisement
 
         Private ReadOnly states As New Dictionary(Of ULong, AddressState)
 
-        Public Sub New()
-        End Sub
-
-        Public Sub New(advertisementFilter As BluetoothLEAdvertisementFilter)
-            Me.AdvertisementFilter = advertisementFilter
-        End Sub
-
         Public Property AdvertisementFilter As BluetoothLEAdvertisementFilter = New BluetoothLEAdvertisementFilter
         Public Property SignalStrengthFilter As BluetoothSignalStrengthFilter = New BluetoothSignalStrengthFilter
-        Public Property ScanningMode As BluetoothLEScanningMode = BluetoothLEScanningMode.Passive
         Public ReadOnly Property Status As BluetoothLEAdvertisementWatcherStatus = BluetoothLEAdvertisementWatcherStatus.Created
 
         Public Event Received As TypedEventHandler(Of BluetoothLEAdvertisementWatcher, BluetoothLEAdvertisementReceivedEventArgs)
-        Public Event Stopped As TypedEventHandler(Of BluetoothLEAdvertisementWatcher, BluetoothLEAdvertisementWatcherStoppedEventArgs)
 
         Public Sub Start()
             _Status = BluetoothLEAdvertisementWatcherStatus.Started
@@ -421,7 +328,6 @@ Namespace Global.Windows.Devices.Bluetooth.Advertisement
             SyncLock states
                 states.Clear()
             End SyncLock
-            RaiseEvent Stopped(Me, New BluetoothLEAdvertisementWatcherStoppedEventArgs(BluetoothError.Success))
         End Sub
 
         ''' <summary>One advertising round (called by the stand-in radio's thread).</summary>
@@ -437,7 +343,6 @@ Namespace Global.Windows.Devices.Bluetooth.Advertisement
                     If wantedName <> "" AndAlso wantedName <> r.LocalName Then Continue For
                     Dim rssi = r.Rssi
                     Dim adv As New BluetoothLEAdvertisement With {.LocalName = r.LocalName}
-                    adv.ServiceUuids.Add(StandInReader.ServiceUuid)
                     Dim st As AddressState = Nothing
                     If Not states.TryGetValue(r.Address, st) Then
                         st = New AddressState

@@ -141,7 +141,6 @@ Namespace Global.Syncfusion.WinForms.DataGrid
         ''' <summary>A .NET date format; empty means the short date pattern ("d").</summary>
         Public Property Format As String
         Public Property MaxDateTime As Date = Date.MaxValue
-        Public Property MinDateTime As Date = Date.MinValue
 
         Friend ReadOnly Property EffectiveFormat As String
             Get
