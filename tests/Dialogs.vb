@@ -42,7 +42,15 @@ Public NotInheritable Class Dialogs
             Messages.Add(If(text, String.Join("|", Find(Of Label)(f).Select(Function(l) l.Text))))
             ' Run from the message loop, not inside Tick, so a dialog the answer opens is answered too.
             Dim answer As Action(Of Form) = If(answers.Count > 0, answers.Dequeue(), Sub(x) x.Close())
-            f.BeginInvoke(Sub() answer(f))
+            f.BeginInvoke(Sub()
+                              Try
+                                  answer(f)
+                              Catch ex As Exception
+                                  ' An answer that does not fit this dialog closes it instead.
+                                  Messages.Add("Not answered: " & ex.Message)
+                                  f.Close()
+                              End Try
+                          End Sub)
         Next
     End Sub
 
