@@ -14,7 +14,7 @@ rc=0
 # A fresh home for the run: Mono's file dialogs keep their last folder there and fall back to
 # ~/Desktop, and the program's user settings are written there.
 home=$(mktemp -d); mkdir -p "$home/Desktop"
-HOME=$home run mono "$runner" tests/bin/Debug/net48/Tests.dll -parallel none -noshadow -noappdomain -xml tests/bin/results.xml "$@" || rc=$?
+HOME=$home run mono --debug "$runner" tests/bin/Debug/net48/Tests.dll -parallel none -noshadow -noappdomain -xml tests/bin/results.xml "$@" || rc=$?
 python3 - <<'PY' || true
 import xml.etree.ElementTree as E
 a = E.parse('tests/bin/results.xml').getroot().find('assembly')

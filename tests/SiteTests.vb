@@ -133,7 +133,8 @@ Public Class SiteTests
 
     <Fact>
     Public Sub NewSiteFromTheOpenDialogIsListedAndOpens()
-        NewSite()
+        ' With two sites the Open dialog shows its list (with one it opens that site by itself).
+        NewSite() : NewSite()
         Dim name = NewName("FromOpen")
         Dim listed As Boolean
         Using d As New Dialogs(Sub(f)
