@@ -130,6 +130,21 @@ Public Class StartTests
     End Sub
 
     <Fact>
+    Public Sub SettingsNeverAssignedKeepTheirDefaultsWhenSavedAtExit()
+        Dim lang = Settings.Language, ui = Thread.CurrentThread.CurrentUICulture
+        Try
+            Settings.Reload()
+            Startup()
+            Settings.Save()
+            Settings.Reload()
+            Assert.Equal(("en", True, #1/1/2000#, 7), (Settings.Language, Settings.AutoCheckNewSoftwareVersion, Settings.AutoCheckLastDate, Settings.AutoCheckPeriod))
+        Finally
+            Settings.Language = lang
+            Thread.CurrentThread.CurrentUICulture = ui
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub ChosenLanguageIsStoredAndEveryTextFollowsAfterTheRestart()
         Dim lang = Settings.Language, ui = Thread.CurrentThread.CurrentUICulture
         Dim main = NewMain()

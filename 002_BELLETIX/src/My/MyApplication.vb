@@ -3,6 +3,11 @@ Namespace My
     Partial Class MyApplication
         Private Sub MyApplication_Startup(sender As Object, e As ApplicationServices.StartupEventArgs) Handles Me.Startup
             Try
+                ' Under Mono a setting that still holds its default is saved as an empty value: assigned once, it is saved as it is.
+                My.Settings.Language = My.Settings.Language
+                My.Settings.AutoCheckNewSoftwareVersion = My.Settings.AutoCheckNewSoftwareVersion
+                My.Settings.AutoCheckLastDate = My.Settings.AutoCheckLastDate
+                My.Settings.AutoCheckPeriod = My.Settings.AutoCheckPeriod
                 My.Application.ChangeUICulture(My.Settings.Language)
                 Call subGetSettings()      ' moze i ovdeka da stoi ova funkcija
                 Call getOEM()
