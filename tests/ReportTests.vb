@@ -157,7 +157,7 @@ Public Class ReportTests
                       Sql("INSERT INTO Events (EventTime, Event, UserX, Relay1Action, Relay2Action, AccessType, Reader) VALUES (?, ?, ?, ?, ?, ?, ?)", t.AddMinutes(minute), code, user, 1, 2, 11, reader)
                   End Sub
         add(18, 5, door, 1) : add(20, 200, 999, 2) : add(3, 5, door, 3) : add(7, 5, door, 4)
-        add(8, 0, door, 5) : add(13, 5, door, 6) : add(1, 5, door, 7) : add(250, 5, door, 8) : add(18, 5, door, -60 * 24 * 30)
+        add(8, 0, door, 5) : add(13, 5, door, 6) : add(1, 5, door, 7) : add(250, 5, door, 8) : add(18, 5, door, -60 * 24 * 8)
         main.btnReports.PerformClick()
         Dim ev = Function(n As Integer) BELLETIX.My.Resources.ResourceManager.GetString("EventX" & n)
         Dim act = BELLETIX.My.Resources.Activate, open = BELLETIX.My.Resources.Open, card = BELLETIX.My.Resources.Card

@@ -59,11 +59,11 @@ Public Class frmReports
     End Sub
 
     Private Sub btnLoadReport_Click(sender As Object, e As EventArgs) Handles btnLoadReport.Click
-        ' The range is widened by one day on each side. A From of day N gives a lower bound of
-        ' midnight on day N-1, and a To of day M gives an upper bound of midnight on day M+1. The
-        ' dates are written as M/d/yyyy inside # delimiters with the invariant culture, so the
+        ' A From of day N gives a lower bound of midnight on day N, and a To of day M gives an
+        ' upper bound of midnight on day M+1, so the whole To day is taken in. The dates are
+        ' written as M/d/yyyy inside # delimiters with the invariant culture, so the
         ' literal does not depend on the user's locale.
-        Dim dbCommand As OleDb.OleDbCommand = New OleDb.OleDbCommand("Select EventTime, Event, UserX, Relay1Action, Relay2Action, AccessType, Description, Reader FROM Events WHERE EventTime BETWEEN #" + dtpFromDate.Value.AddDays(-1).ToString("M/d/yyyy", CultureInfo.InvariantCulture) + "# AND #" + dtpToDate.Value.AddDays(1).ToString("M/d/yyyy", CultureInfo.InvariantCulture) + "# ORDER BY EventTime", dbConnection)
+        Dim dbCommand As OleDb.OleDbCommand = New OleDb.OleDbCommand("Select EventTime, Event, UserX, Relay1Action, Relay2Action, AccessType, Description, Reader FROM Events WHERE EventTime BETWEEN #" + dtpFromDate.Value.ToString("M/d/yyyy", CultureInfo.InvariantCulture) + "# AND #" + dtpToDate.Value.AddDays(1).ToString("M/d/yyyy", CultureInfo.InvariantCulture) + "# ORDER BY EventTime", dbConnection)
         Dim dbReader As OleDb.OleDbDataReader
         Dim dRow As DataRow
         Dim eventIndex, readerID As Integer
