@@ -245,23 +245,32 @@ Public Class ReaderTests
 
     <Fact>
     Public Sub UpdateReaderThenReadPropertiesShowsWhatWasSent()
-        Dim r = Start()
-        Dim h = dtHolidays.Rows.Find(3)
-        h("Enabled") = 2
-        h("Start") = #12/24/2024#
-        h("Stop") = #12/26/2024#
-        frm.dtpAutoOpen1.Value = Today.AddHours(8).AddMinutes(30)
-        frm.CheckDay2.Checked = True
-        frm.btnSave.PerformClick()
-        Assert.Equal({ReaderConfigOK}, Click(frm.btnUpdateReader))
-        Assert.Equal(New Byte() {1, 1, 3, 3, 2, 4, 1}, r.Configuration)
-        Assert.Equal(New Byte() {2, 24, 12, 24, 26, 12, 24}, r.Holidays.Skip(14).Take(7))
-        Assert.Equal(New Byte() {8, 30, 0, 0, 2, 0, 0, 0, 0, 0}, r.AutoOpen)
-        Assert.InRange(r.ClockOffset.TotalSeconds, -2, 2)
-        Dim m = Click(frm.btnGetReaderPropertiees).Single
-        For Each part In {FirmwareVersion & ": 1.0", "24/12/2024 - 26/12/2024", "08:30 - 00:00 , " & Res("WD1"), Users & ": 0"}
-            Assert.Contains(part, m)
-        Next
+        ' A zone whose daylight saving is in force today (Berlin from April to mid-October, else Sydney): Mono gives its rules as fixed dates.
+        Dim tz = Environment.GetEnvironmentVariable("TZ"), zone = If(Today >= New Date(Today.Year, 4, 1) AndAlso Today < New Date(Today.Year, 10, 15), ("Europe/Berlin", 3), ("Australia/Sydney", 4))
+        Environment.SetEnvironmentVariable("TZ", zone.Item1)
+        TimeZoneInfo.ClearCachedData()
+        Try
+            Dim r = Start()
+            Dim h = dtHolidays.Rows.Find(3)
+            h("Enabled") = 2
+            h("Start") = #12/24/2024#
+            h("Stop") = #12/26/2024#
+            frm.dtpAutoOpen1.Value = Today.AddHours(8).AddMinutes(30)
+            frm.CheckDay2.Checked = True
+            frm.btnSave.PerformClick()
+            Assert.Equal({ReaderConfigOK}, Click(frm.btnUpdateReader))
+            Assert.Equal(New Byte() {1, 1, 3, 3, 2, 4, 1}, r.Configuration)
+            Assert.Equal(New Byte() {2, 24, 12, 24, 26, 12, 24}, r.Holidays.Skip(14).Take(7))
+            Assert.Equal(New Byte() {8, 30, 0, 0, 2, 0, 0, 0, 0, 0}, r.AutoOpen)
+            Assert.InRange(r.ClockOffset.TotalSeconds, -2, 2)
+            Dim m = Click(frm.btnGetReaderPropertiees).Single
+            For Each part In {FirmwareVersion & ": 1.0", "24/12/2024 - 26/12/2024", "08:30 - 00:00 , " & Res("WD1"), Users & ": 0", Res("Month10"), Res("Month" & zone.Item2)}
+                Assert.Contains(part, m)
+            Next
+        Finally
+            Environment.SetEnvironmentVariable("TZ", tz)
+            TimeZoneInfo.ClearCachedData()
+        End Try
     End Sub
 
     <Fact>

@@ -131,8 +131,8 @@ Partial Public Class frmReaders
                         sDaylightSaving &= String.Format("{0}{1}{2} = {3}:{4:D2},  {5}, {6} {7}, {8}", vbNewLine, vbTab, My.Resources.StartX, Xstart \ 60, Xstart Mod 60, My.Resources.ResourceManager.GetString("WD" & (DST(2) And 7).ToString()), My.Resources.Week, DST(3) And 7, My.Resources.ResourceManager.GetString("Month" & CType((DST(3) >> 3) And 15, String)))
                         sDaylightSaving &= String.Format("{0}{1}{2} =   {3}:{4:D2},  {5}, {6} {7}, {8}", vbNewLine, vbTab, My.Resources.EndX, Xend \ 60, Xend Mod 60, My.Resources.ResourceManager.GetString("WD" & (DST(6) And 7).ToString()), My.Resources.Week, DST(7) And 7, My.Resources.ResourceManager.GetString("Month" & CType((DST(7) >> 3) And 15, String)))
                     Else
-                        sDaylightSaving &= String.Format("{0}{1}{2} = {3}:{4:D2},  {5:D2} {6}", vbNewLine, vbTab, My.Resources.StartX, Xstart \ 60, Xstart Mod 60, DST(2) >> 3, My.Resources.ResourceManager.GetString("Month" & (DST(3) >> 3).ToString()))
-                        sDaylightSaving &= String.Format("{0}{1}{2} = {3}:{4:D2},  {5:D2} {6}", vbNewLine, vbTab, My.Resources.EndX, Xend \ 60, Xend Mod 60, DST(6) >> 3, My.Resources.ResourceManager.GetString("Month" & (DST(7) >> 3).ToString()))
+                        sDaylightSaving &= String.Format("{0}{1}{2} = {3}:{4:D2},  {5:D2} {6}", vbNewLine, vbTab, My.Resources.StartX, Xstart \ 60, Xstart Mod 60, DST(2) >> 3, My.Resources.ResourceManager.GetString("Month" & ((DST(3) >> 3) And 15).ToString()))
+                        sDaylightSaving &= String.Format("{0}{1}{2} = {3}:{4:D2},  {5:D2} {6}", vbNewLine, vbTab, My.Resources.EndX, Xend \ 60, Xend Mod 60, DST(6) >> 3, My.Resources.ResourceManager.GetString("Month" & ((DST(7) >> 3) And 15).ToString()))
                     End If
                 End If
                 ' An unknown type code is shown as its number.
