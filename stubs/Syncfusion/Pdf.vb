@@ -105,12 +105,12 @@ Namespace Global.Syncfusion.Pdf
             End If
         End Sub
 
-        ''' <summary>Draws on a printer page: k is page units (points) per point, f the font scale.
+        ''' <summary>Draws on a printer page: k is page units (points) per point, for coordinates and font alike.
         ''' Coordinates are scaled here, not by a transform (libgdiplus places text wrongly under one); the font is
         ''' sized in world units, since libgdiplus sizes a font in points at 96 dpi on a 72 dpi printer page.</summary>
-        Public Sub Draw(g As System.Drawing.Graphics, k As Single, f As Single)
+        Public Sub Draw(g As System.Drawing.Graphics, k As Single)
             If Kind = "T" Then
-                Using font As New Font(PdfFonts.FamilyName(Family), Size * f, CType(CInt(Style), FontStyle), GraphicsUnit.World),
+                Using font As New Font(PdfFonts.FamilyName(Family), Size * k, CType(CInt(Style), FontStyle), GraphicsUnit.World),
                       brush As New SolidBrush(Color.FromArgb(Argb))
                     g.DrawString(Text, font, brush, X * k, Y * k, StringFormat.GenericTypographic)
                 End Using
@@ -332,7 +332,7 @@ Namespace Global.Syncfusion.Windows.Forms.PdfViewer
                             e.Graphics.PageUnit = GraphicsUnit.Point
                             Dim scale = Math.Min(e.PageBounds.Width * 0.72F / Global.Syncfusion.Pdf.PdfDocument.PageWidth,
                                                  e.PageBounds.Height * 0.72F / Global.Syncfusion.Pdf.PdfDocument.PageHeight)
-                            For Each op In pages(current) : op.Draw(e.Graphics, scale, scale) : Next
+                            For Each op In pages(current) : op.Draw(e.Graphics, scale) : Next
                             current += 1
                             e.HasMorePages = current <= last
                         End Sub
