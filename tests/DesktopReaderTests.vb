@@ -67,6 +67,12 @@ Public Class DesktopReaderTests
             Assert.True(Pump(Function() events.Count = 2, 3), "no event when the reader was removed")
             Assert.Equal(CInt(READER_ID.NA), events(1).device)
             Assert.Equal(CInt(READER_ID.NA), r.AttachedDevice)
+
+            ' Plugged in again: a card command sent before the next search gets the card's reply.
+            Present(card:="7002")
+            Dim card = r.ReadCardID(1)
+            Assert.Equal({255, 1}, {card.ErrorCode, card.CardType})
+            Assert.Equal(7002UI, BitConverter.ToUInt32(card.ID, 0))
         End Using
     End Sub
 

@@ -1055,9 +1055,14 @@ Public Class Reader
         Dim TempVendor As Integer = 1240  'Vendor ID (&H4D8)
 
         Try
-            ' Reset first, so any exit before a successful product-code query reports 255.
+            ' Reset first, so any exit before a successful product-code query reports 255. The
+            ' handles and notification of an earlier search are closed before new ones are opened.
             _AttachedDevice = 255
             myDeviceDetected = False
+            If hidHandle IsNot Nothing Then If Not hidHandle.IsInvalid Then hidHandle.Close()
+            If readHandle IsNot Nothing Then If Not readHandle.IsInvalid Then readHandle.Close()
+            If writeHandle IsNot Nothing Then If Not writeHandle.IsInvalid Then writeHandle.Close()
+            MyDeviceManagement.StopReceivingDeviceNotifications(deviceNotificationHandle)
             Call modHid.HidD_GetHidGuid(hidGuid)
             deviceFound = MyDeviceManagement.FindDeviceFromGuid(hidGuid, Devices)
             If deviceFound = True Then
@@ -1226,8 +1231,12 @@ Public Class Reader
             '(as with a mouse or keyboard under Windows 2000/XP).
             If (myDeviceDetected = False) Then
                 ' With no reader present, a full search runs here. If it still finds nothing, no
-                ' request is sent and the caller's wait runs out its deadline.
+                ' request is sent and the caller's wait runs out its deadline. The search sends its
+                ' own product-code request, so the caller's request and a cleared flag are put back.
+                Dim request() As Byte = CType(outputReportBuffer.Clone(), Byte())
                 myDeviceDetected = (FindTheHid() <> 255)
+                outputReportBuffer = request
+                CommunicationSuccess = False
             End If
             ' Test for a valid device handle-
             If myDeviceDetected Then
