@@ -94,6 +94,9 @@ Public Class ReaderTests
         Dim r = Start()
         main.btnScan.PerformClick()
         Dim grid = main.MdiChildren.OfType(Of frmScannedReaders).Single.dgvReaders
+        ' The watcher raises its events on its own thread; the grid is written on the window's.
+        Dim offThread = False
+        AddHandler grid.CellValueChanged, Sub(s, e) offThread = offThread OrElse grid.InvokeRequired
         Dim row = Function() grid.Rows.Cast(Of DataGridViewRow).FirstOrDefault(Function(x) x.Cells(0).Value.ToString = r.Serial)
         Assert.True(WaitFor(Function() row() IsNot Nothing AndAlso "-60".Equals(row().Cells(4).Value)))
         Assert.Equal({"Door", "True"}, {row().Cells(1).Value.ToString, row().Cells(2).Value.ToString})
@@ -102,6 +105,7 @@ Public Class ReaderTests
         Assert.True(WaitFor(Function() row() IsNot Nothing AndAlso Not CBool(row().Cells(2).Value) AndAlso Not frm.flpBLEButtons.Enabled AndAlso Not frm.btnActivateDoor2.Enabled))
         InRange(r.Serial)
         Assert.True(WaitFor(Function() frm.flpBLEButtons.Enabled AndAlso frm.btnActivateDoor1.Enabled))
+        Assert.False(offThread)
     End Sub
 
     <Fact>
@@ -134,8 +138,21 @@ Public Class ReaderTests
             Assert.Equal({EnterReaderName, ReaderNameExists, InvalidSerialNumber, InvalidPairingKey, InvalidPassword}, {d.Messages(1), d.Messages(2), d.Messages(3), d.Messages(5), d.Messages(6)})
         End Using
         Assert.Equal({"Gate", r.Serial}, {frm.txtReaderName.Text, frm.rowReader("Serial").ToString})
+        ' A save that fails (the site file is no site) is shown and stays pending; the next save stores it.
+        Dim file = SitesFolderSlash & site & ".accdb"
+        IO.File.Move(file, file & ".bak")
+        IO.File.WriteAllBytes(file, {})
+        Using d As New Dialogs(NewReader("Lift", "B" & r.Serial.Substring(1)))
+            frm.btnAdd.PerformClick()
+            Assert.StartsWith("subDatabaseUpdate", d.Messages.Last)
+        End Using
+        IO.File.Delete(file)
+        IO.File.Move(file & ".bak", file)
+        Using New Dialogs()
+            frm.btnSave.PerformClick()
+        End Using
         Reopen()
-        Assert.Equal({"Door", "Gate"}, dtReaders.Rows.Cast(Of DataRow).Select(Function(x) x("Name").ToString))
+        Assert.Equal({"Door", "Gate", "Lift"}, dtReaders.Rows.Cast(Of DataRow).Select(Function(x) x("Name").ToString))
     End Sub
 
     <Fact>
@@ -222,6 +239,11 @@ Public Class ReaderTests
         Dim noReply = Click(frm.btnActivateDoor1)
         frm.txtReaderSerial.Text = "ABCDEF012345"
         Assert.Equal({Res("BLEError3"), Res("BLEError3"), Res("BLEError14"), ReaderNotOnline}, wrongPassword.Concat(wrongKey).Concat(noReply).Concat(Click(frm.btnActivateDoor1)))
+        frm.txtReaderSerial.Text = ""
+        frm.TabControl1.SelectedTab = frm.tabBasic
+        For Each b In {frm.btnDetectReaderType, frm.btnUpdateReader, frm.btnGetReaderPropertiees, frm.btnDeleteAllEvents, frm.btnFirmwareUpdate}
+            Assert.Equal({ReaderNotOnline}, Click(b))
+        Next
         Assert.Equal(StandInRelayState.Off, r.RelayState(1))
     End Sub
 

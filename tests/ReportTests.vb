@@ -85,11 +85,21 @@ Public Class ReportTests
         Edit(g, 0, "Enabled", BELLETIX.My.Resources.RepeatEachYear)
         Edit(g, 0, "Start", day.ToString("d"))
         Edit(g, 0, "Stop", day.AddDays(2).ToString("d"))
+        ' A save that fails (the site file is no site) is shown and stays pending.
+        Dim file = SitesFolderSlash & name & ".accdb"
+        IO.File.Move(file, file & ".bak")
+        IO.File.WriteAllBytes(file, {})
+        Using d As New Dialogs()
+            f.btnSave.PerformClick()
+            Assert.StartsWith("btnSave_Click", d.Messages.Single)
+        End Using
+        IO.File.Delete(file)
+        IO.File.Move(file & ".bak", file)
         f.btnSave.PerformClick()
 
         f.cbHolidayTemplate.SelectedItem = BELLETIX.My.Resources.France
         f.btnTemplate.PerformClick()
-        Assert.Equal("Fête nationale|2|H13|0", String.Join("|", dtHolidays.Rows.Find(7)("Name"), dtHolidays.Rows.Find(7)("Enabled"), dtHolidays.Rows.Find(13)("Name"), dtHolidays.Rows.Find(13)("Enabled")))
+        Assert.Equal("Fête nationale|2|14.07|H13|0", String.Join("|", dtHolidays.Rows.Find(7)("Name"), dtHolidays.Rows.Find(7)("Enabled"), CDate(dtHolidays.Rows.Find(7)("Start")).ToString("dd.MM"), dtHolidays.Rows.Find(13)("Name"), dtHolidays.Rows.Find(13)("Enabled")))
         f.btnRestore.PerformClick()
         Assert.Equal("Xmas|H7", dtHolidays.Rows.Find(1)("Name") & "|" & dtHolidays.Rows.Find(7)("Name"))
 

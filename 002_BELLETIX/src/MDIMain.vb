@@ -321,7 +321,7 @@ Public Class MDIMain
         btnLanguage.Text = newLanguage.Key
         btnLanguage.Image = My.Resources.ResourceManager.GetObject("img" & newLanguage.Value)
 
-        My.Application.ChangeUICulture(My.Settings.Language)
+        My.Application.ChangeUICulture(newLanguage.Value)
         ' The texts set by subSetupText keep the old language until the app restarts, hence the
         ' message.
         My.Settings.Language = newLanguage.Value
@@ -459,7 +459,11 @@ Public Class MDIMain
                 For Each r As DataGridViewRow In objForm.dgvReaders.Rows
                     ' Only the first matching row is updated, and Exit Sub also ends the search
                     ' across any other scanner forms.
-                    If r.Cells("colID").Value.ToString = Hex(eventArgs.BluetoothAddress).PadLeft(12, "0"c) Then r.Cells("colSignal").Value = eventArgs.RawSignalStrengthInDBm.ToString : Exit Sub
+                    ' The watcher raises this on its own thread, so the cell is written on the window's.
+                    If r.Cells("colID").Value.ToString = Hex(eventArgs.BluetoothAddress).PadLeft(12, "0"c) Then
+                        objForm.Invoke(Sub() r.Cells("colSignal").Value = eventArgs.RawSignalStrengthInDBm.ToString)
+                        Exit Sub
+                    End If
                 Next
             Next
         Catch

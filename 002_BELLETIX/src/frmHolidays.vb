@@ -38,7 +38,7 @@ Public Class frmHolidays
         New stHolidays With {.HolName = "Reformationstag", .StartDay = 31, .StartMonth = 10, .StopDay = 31, .StopMonth = 10},
         New stHolidays With {.HolName = "Allerheiligen", .StartDay = 1, .StartMonth = 11, .StopDay = 1, .StopMonth = 11},
         New stHolidays With {.HolName = "Buß- und Bettag", .StartDay = 22, .StartMonth = 11, .StopDay = 22, .StopMonth = 11},
-        New stHolidays With {.HolName = "Erster Weihnachtsfeiertag", .StartDay = 25, .StartMonth = 12, .StopDay = 26, .StopMonth = 12},
+        New stHolidays With {.HolName = "Erster Weihnachtsfeiertag", .StartDay = 25, .StartMonth = 12, .StopDay = 25, .StopMonth = 12},
         New stHolidays With {.HolName = "Zweiter Weihnachtsfeiertag", .StartDay = 26, .StartMonth = 12, .StopDay = 26, .StopMonth = 12}
     }
 
@@ -49,7 +49,7 @@ Public Class frmHolidays
         New stHolidays With {.HolName = "Fête du huitième mai Or Jour de la Victoire 45", .StartDay = 8, .StartMonth = 5, .StopDay = 8, .StopMonth = 5},
         New stHolidays With {.HolName = "Jour de l'Ascension, 40 days after Easter", .StartDay = 25, .StartMonth = 5, .StopDay = 25, .StopMonth = 5},
         New stHolidays With {.HolName = "Lundi de Pentecôte", .StartDay = 5, .StartMonth = 6, .StopDay = 5, .StopMonth = 6},
-        New stHolidays With {.HolName = "Fête nationale", .StartDay = 14, .StartMonth = 6, .StopDay = 14, .StopMonth = 6},
+        New stHolidays With {.HolName = "Fête nationale", .StartDay = 14, .StartMonth = 7, .StopDay = 14, .StopMonth = 7},
         New stHolidays With {.HolName = "Assomption", .StartDay = 15, .StartMonth = 8, .StopDay = 15, .StopMonth = 8},
         New stHolidays With {.HolName = "La Toussaint", .StartDay = 1, .StartMonth = 11, .StopDay = 1, .StopMonth = 11},
         New stHolidays With {.HolName = "Jour d'armistice", .StartDay = 11, .StartMonth = 11, .StopDay = 11, .StopMonth = 11},
@@ -300,7 +300,8 @@ Public Class frmHolidays
             ' pending.
             daHolidays.Update(dtHolidays)
         Catch ex As Exception
-
+            ' A failed save is shown, and its changes stay pending.
+            MsgBox(System.Reflection.MethodBase.GetCurrentMethod().Name & ", Exception: ," & ex.Message)
         End Try
     End Sub
 
@@ -311,8 +312,10 @@ Public Class frmHolidays
         Else
             Select Case MsgBox(My.Resources.SaveChangesQuestion, vbYesNoCancel)
                 Case MsgBoxResult.Yes
-                    ' After Yes the form stays open. Cancel keeps the edits and the form.
-                    daHolidays.Update(dtHolidays)
+                    ' After Yes the form closes once the save succeeded. Cancel keeps the edits and
+                    ' the form.
+                    btnSave_Click(sender, e)
+                    If IsNothing(dtHolidays.GetChanges) Then Me.Close()
 
                 Case MsgBoxResult.No
                     dtHolidays.RejectChanges()

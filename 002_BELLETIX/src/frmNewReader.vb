@@ -34,11 +34,12 @@ Public Class frmNewReader
 
 
     Private Sub btnAvailableReaders_Click(sender As Object, e As EventArgs) Handles btnAvailableReaders.Click
-        Dim frmScanned As New frmScannedReaders(False, True, True, False, True)
+        Using frmScanned As New frmScannedReaders(False, True, True, False, True)
 
-        If frmScanned.ShowDialog = System.Windows.Forms.DialogResult.OK Then
-            Me.txtReaderSerial.Text = frmScanned.ReaderID
-        End If
+            If frmScanned.ShowDialog = System.Windows.Forms.DialogResult.OK Then
+                Me.txtReaderSerial.Text = frmScanned.ReaderID
+            End If
+        End Using
     End Sub
 
     ''' <summary>

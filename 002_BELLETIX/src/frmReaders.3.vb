@@ -26,7 +26,8 @@ Partial Public Class frmReaders
         Static recData As New List(Of Byte)
 
         Try
-            SyncLock New Object
+            ' The frame buffer itself is the lock, the same object for every notification.
+            SyncLock recData
                 Dim reader() As Byte = New Byte(CInt(args.CharacteristicValue.Length) - 1) {}
                 CryptographicBuffer.CopyToByteArray(args.CharacteristicValue, reader)
                 ' A status of 0 means a new frame starts with this notification, so leftover bytes
@@ -112,7 +113,7 @@ Partial Public Class frmReaders
             Exit Sub
         End If
         ' The serial is parsed as hexadecimal and must be among the readers currently seen.
-        If Not listWatchedReaders.Contains(Convert.ToUInt64(txtReaderSerial.Text, 16)) Then
+        If Not listWatchedReaders.Contains(Val("&H" & txtReaderSerial.Text)) Then
             MsgBox(My.Resources.ReaderNotOnline)
             Exit Sub
         End If
@@ -169,7 +170,7 @@ Partial Public Class frmReaders
             ActiveControl = txtPairingKey
             Exit Sub
         End If
-        If Not listWatchedReaders.Contains(Convert.ToUInt64(txtReaderSerial.Text, 16)) Then
+        If Not listWatchedReaders.Contains(Val("&H" & txtReaderSerial.Text)) Then
             MsgBox(My.Resources.ReaderNotOnline)
             Exit Sub
         End If
@@ -213,7 +214,7 @@ Partial Public Class frmReaders
             ActiveControl = txtPairingKey
             Exit Sub
         End If
-        If Not listWatchedReaders.Contains(Convert.ToUInt64(txtReaderSerial.Text, 16)) Then
+        If Not listWatchedReaders.Contains(Val("&H" & txtReaderSerial.Text)) Then
             MsgBox(My.Resources.ReaderNotOnline)
             Exit Sub
         End If

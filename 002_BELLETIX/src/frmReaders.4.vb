@@ -17,7 +17,7 @@ Partial Public Class frmReaders
         ElseIf txtPairingKey.TextLength <> 8 Then
             MsgBox(My.Resources.PairingKeyInvalid)
             ActiveControl = txtPairingKey
-        ElseIf Not listWatchedReaders.Contains(Convert.ToUInt64(txtReaderSerial.Text, 16)) Then
+        ElseIf Not listWatchedReaders.Contains(Val("&H" & txtReaderSerial.Text)) Then
             MsgBox(My.Resources.ReaderNotOnline)
         Else
             Dim btnLockDoor As Button = CType(sender, Button)
@@ -67,7 +67,7 @@ Partial Public Class frmReaders
         ElseIf txtPairingKey.TextLength <> 8 Then
             MsgBox(My.Resources.PairingKeyInvalid)
             ActiveControl = txtPairingKey
-        ElseIf Not listWatchedReaders.Contains(Convert.ToUInt64(txtReaderSerial.Text, 16)) Then
+        ElseIf Not listWatchedReaders.Contains(Val("&H" & txtReaderSerial.Text)) Then
             MsgBox(My.Resources.ReaderNotOnline)
         Else
             Dim frm As New frmAdminPassword

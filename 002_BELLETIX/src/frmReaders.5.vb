@@ -18,9 +18,9 @@ Partial Public Class frmReaders
             Exit Sub
         End If
 
-        ' The serial text is read as hexadecimal, so "1A" gives 26. This parse runs before the
-        ' Try.
-        If listWatchedReaders.Contains(Convert.ToUInt64(txtReaderSerial.Text, 16)) = False Then
+        ' The serial text is read as hexadecimal, so "1A" gives 26; an empty or non-hex text gives
+        ' no address of a reader in range.
+        If listWatchedReaders.Contains(Val("&H" & txtReaderSerial.Text)) = False Then
             MsgBox(My.Resources.ReaderNotOnline)
             Exit Sub
         End If
@@ -107,7 +107,7 @@ Partial Public Class frmReaders
             Exit Sub
         End If
 
-        If listWatchedReaders.Contains(Convert.ToUInt64(txtReaderSerial.Text, 16)) = False Then
+        If listWatchedReaders.Contains(Val("&H" & txtReaderSerial.Text)) = False Then
             MsgBox(My.Resources.ReaderNotOnline)
             Exit Sub
         End If
@@ -163,7 +163,7 @@ Partial Public Class frmReaders
         ElseIf txtPairingKey.TextLength <> 8 Then
             MsgBox(My.Resources.PairingKeyInvalid)
             ActiveControl = txtPairingKey
-        ElseIf Not listWatchedReaders.Contains(Convert.ToUInt64(txtReaderSerial.Text, 16)) Then
+        ElseIf Not listWatchedReaders.Contains(Val("&H" & txtReaderSerial.Text)) Then
             MsgBox(My.Resources.ReaderNotOnline)
         Else
             btnUploadUserToReader.Enabled = False
@@ -235,7 +235,7 @@ Partial Public Class frmReaders
         ElseIf txtPairingKey.TextLength <> 8 Then
             MsgBox(My.Resources.PairingKeyInvalid)
             ActiveControl = txtPairingKey
-        ElseIf Not listWatchedReaders.Contains(Convert.ToUInt64(txtReaderSerial.Text, 16)) Then
+        ElseIf Not listWatchedReaders.Contains(Val("&H" & txtReaderSerial.Text)) Then
             MsgBox(My.Resources.ReaderNotOnline)
         Else
             btnGetEvents.Enabled = False

@@ -28,7 +28,7 @@ Partial Public Class frmReaders
             Exit Sub
         End If
         ' The serial text is read as hexadecimal before it is looked up among the online readers.
-        If Not listWatchedReaders.Contains(Convert.ToUInt64(txtReaderSerial.Text, 16)) Then
+        If Not listWatchedReaders.Contains(Val("&H" & txtReaderSerial.Text)) Then
             MsgBox(My.Resources.ReaderNotOnline)
             Exit Sub
         End If

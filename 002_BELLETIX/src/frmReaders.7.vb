@@ -26,7 +26,7 @@ Partial Public Class frmReaders
             Return
         End If
         ' The serial is read as hexadecimal, the same value later used as the Bluetooth address.
-        If Not listWatchedReaders.Contains(Convert.ToUInt64(txtReaderSerial.Text, 16)) Then
+        If Not listWatchedReaders.Contains(Val("&H" & txtReaderSerial.Text)) Then
             MsgBox(My.Resources.ReaderNotOnline)
             Return
         End If
@@ -60,7 +60,7 @@ Partial Public Class frmReaders
             If retVal = 255 Then
                 ' The 10 second wait runs only if disposing succeeded. It gives the restarted
                 ' reader time to come back.
-                Thread.Sleep(10000)
+                Await Task.Delay(10000)
             End If
             retVal = Await ConnectBluetoothDevice()
             ' Only one retry is made.
@@ -79,7 +79,7 @@ Partial Public Class frmReaders
                     FirmwareCode.RemoveAt(0)
                     retVal = Await SendFirmwareBlock(FirmwareCode)
                     If retVal = 255 Then
-                        Thread.Sleep(1000)
+                        Await Task.Delay(1000)
                         retVal = Await EndFirmwareUpdate()
                     End If
                 End If

@@ -180,6 +180,8 @@ Partial Public Class frmReaders
                         End If
                     Next
                 End If
+                ' With no rule in force now, the nine zero bytes stand in here too.
+                If tmpList.Count = 2 Then tmpList.AddRange({&H0, &H0, &H0, &H0, &H0, &H0, &H0, &H0, &H0})
             End If
             tmpList.Add(&H0)
             RandomNumber += 4S

@@ -57,7 +57,9 @@ Public Class frmRestore
             dgvCopies.Rows.Clear()
 
             For i = 0 To FullNamesList.Count - 1
-                If FullNamesList(i) Like comboSites.Text & " ####.##.## ##.##.##" Then
+                ' The site name is compared as text, since it may hold characters that Like reads
+                ' as a pattern (#, ?, *, [).
+                If FullNamesList(i).StartsWith(comboSites.Text & " ") AndAlso Mid(FullNamesList(i), comboSites.Text.Length + 2) Like "####.##.## ##.##.##" Then
                     ' The last 19 characters are the stamp, which the restore step uses to rebuild
                     ' the file name.
                     dgvCopies.Rows.Add(Microsoft.VisualBasic.Right(FullNamesList(i), 19), RestoreText)

@@ -39,21 +39,22 @@ Public Class frmSiteOptions
     End Sub
 
     Private Sub btnChangePassword_Click(sender As Object, e As EventArgs) Handles btnChangePassword.Click
-        Dim frmChngKey = New frmChangePairingKey
-        Dim chngKey = frmChngKey.ShowDialog
-        If chngKey = DialogResult.OK Then
-            If dtSistem.Rows.Find("Password")("Value1").ToString <> frmChngKey.txtPasswordSite.Text Then
-                MsgBox(My.Resources.IncorrectPassword)
-                Exit Sub
+        Using frmChngKey = New frmChangePairingKey
+            Dim chngKey = frmChngKey.ShowDialog
+            If chngKey = DialogResult.OK Then
+                If dtSistem.Rows.Find("Password")("Value1").ToString <> frmChngKey.txtPasswordSite.Text Then
+                    MsgBox(My.Resources.IncorrectPassword)
+                    Exit Sub
+                End If
+                If frmChngKey.txtPasswordSiteNew.Text <> frmChngKey.txtPasswordSiteConfirm.Text Then
+                    MsgBox(My.Resources.NewPasswordNoMatch)
+                    Exit Sub
+                End If
+                dtSistem.Rows.Find("Password")("Value1") = frmChngKey.txtPasswordSiteNew.Text
+                daSistem.Update(dtSistem)
+                MsgBox(My.Resources.PasswordChanged)
             End If
-            If frmChngKey.txtPasswordSiteNew.Text <> frmChngKey.txtPasswordSiteConfirm.Text Then
-                MsgBox(My.Resources.NewPasswordNoMatch)
-                Exit Sub
-            End If
-            dtSistem.Rows.Find("Password")("Value1") = frmChngKey.txtPasswordSiteNew.Text
-            daSistem.Update(dtSistem)
-            MsgBox(My.Resources.PasswordChanged)
-        End If
+        End Using
     End Sub
 
     Private Sub btnSave_Click(sender As Object, e As EventArgs) Handles btnSave.Click

@@ -466,7 +466,7 @@ Partial Public Class frmUsers
     End Function
     Sub EnrollFingerFromUSB(ByVal finger As Integer)
         ' Disabled while the reader works so that neither a second click nor another user can be
-        ' chosen meanwhile. The empty Catch still lets it be re-enabled.
+        ' chosen meanwhile. The Catch still lets it be re-enabled.
         tlpMain.Enabled = False
 
 
@@ -484,8 +484,8 @@ Partial Public Class frmUsers
             Else
                 MsgBox(My.Resources.ResourceManager.GetString("USBError" & retFingerData.ErrorCode.ToString))
             End If
-        Catch
-
+        Catch ex As Exception
+            MsgBox(Reflection.MethodInfo.GetCurrentMethod.Name & ", Exception: ," & ex.Message)
         End Try
         tlpMain.Enabled = True
 

@@ -21,9 +21,9 @@ Partial Public Class frmUsers
         Static dr As Integer, ds As New List(Of Byte)
 
         Try
-            Dim lck As New Object
             Dim DatReceived(args.CharacteristicValue.Length - 1) As Byte
-            SyncLock (lck)
+            ' The frame buffer itself is the lock, the same object for every notification.
+            SyncLock ds
                 CryptographicBuffer.CopyToByteArray(args.CharacteristicValue, DatReceived)
                 ' A new frame only starts when RxStatus is 0, so later fragments append to the
                 ' same static buffer.
@@ -107,6 +107,7 @@ Partial Public Class frmUsers
             g.DrawImage(bm, 0, 0, bmResize.Width, bmResize.Height)
             g.Dispose()
 
+            picFoto.Image?.Dispose()
             picFoto.Image = bmResize
 
         Catch ex As Exception

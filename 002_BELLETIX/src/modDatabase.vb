@@ -286,8 +286,9 @@ Module modDatabase
         Dim new_ID As Integer
 
         Try
-            ' With no added rows, Update opens and closes the shared connection on its own.
-            If tabela.GetChanges(DataRowState.Added) Is Nothing Then
+            ' With no added rows, or in a table not keyed by RedBr (Sistem), whose added rows keep
+            ' their own key, Update opens and closes the shared connection on its own.
+            If tabela.GetChanges(DataRowState.Added) Is Nothing OrElse Not tabela.Columns.Contains("RedBr") Then
                 adapterAccess.Update(tabela)
             Else
                 old_cmd_txt = adapterAccess.SelectCommand.CommandText
@@ -316,10 +317,17 @@ Module modDatabase
             End If
 
         Catch ex As Exception
+            ' A failed save closes the connection it opened, gives the adapter its own select back
+            ' and is shown; its changes stay pending.
+            If old_cmd_txt IsNot Nothing Then
+                dbConnection.Close()
+                adapterAccess.SelectCommand.CommandText = old_cmd_txt
+            End If
+            MsgBox(System.Reflection.MethodBase.GetCurrentMethod().Name & ", Exception: ," & ex.Message)
+            Exit Sub
         End Try
 
-        ' AcceptChanges runs whether or not the save above succeeded. After this call the table
-        ' always reports no pending changes.
+        ' After a successful save the table reports no pending changes.
         tabela.AcceptChanges()
     End Sub
 
