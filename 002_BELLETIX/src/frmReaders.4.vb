@@ -71,8 +71,8 @@ Partial Public Class frmReaders
             MsgBox(My.Resources.ReaderNotOnline)
         Else
             Dim frm As New frmAdminPassword
-            ' Cancelling exits before any control is disabled, so nothing needs restoring.
-            If frm.ShowDialog <> DialogResult.OK Then Exit Sub
+            ' Cancelling exits before any control is disabled, so only the dialog is released.
+            If frm.ShowDialog <> DialogResult.OK Then frm.Dispose() : Exit Sub
             btnUpdateReader.Enabled = False
             Cursor = Cursors.WaitCursor
             Dim retVal As Integer
@@ -111,6 +111,7 @@ Partial Public Class frmReaders
             End Try
             btnUpdateReader.Enabled = True
             Cursor = Cursors.Default
+            frm.Dispose()
         End If
     End Sub
 End Class
