@@ -20,7 +20,7 @@ Public Class Reader
     ''' <summary>
     ''' 255 means no reader attached; FindTheHid and fnGetProductCode use the same value.
     ''' </summary>
-    Private _AttachedDevice As Integer = 255
+    Private _AttachedDevice As Integer = READER_ID.NA
     Private _AttachedDeviceVersion As String = "0"
     Private _SecurityLevel As Integer = 4
     Private _FastMode As Boolean = True
@@ -139,7 +139,7 @@ Public Class Reader
         End Try
     End Sub
 
-    Private Sub frmUSB_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
+    Private Sub Reader_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
         Try
             Shutdown()
         Catch ex As Exception
@@ -176,7 +176,7 @@ Public Class Reader
     '''   2-4-6-8-10-Answer To Rize;3,5,9 and 11 Protocol map)</returns>
     ''' <remarks></remarks>
     Public Function ReadCardID(CardType As Byte) As ReadIDResault
-        Dim ResaultV7 As New ReadIDResault
+        Dim ResaultV As New ReadIDResault
         Try
             ' Request layout: byte 0 is the report ID, byte 1 is &H1, byte 2 is the request length
             ' L, byte 3 is the command, and the checksum goes in byte L.
@@ -206,34 +206,33 @@ Public Class Reader
                 ' A reply byte 2 above &H40 is returned as the device's error code. Anything up to
                 ' &H40 counts as success and is reported as 255.
                 If inputReportBuffer(2) > &H40 Then
-                    ResaultV7.ErrorCode = inputReportBuffer(2)
+                    ResaultV.ErrorCode = inputReportBuffer(2)
                 Else
-                    ResaultV7.ErrorCode = 255
-                    ResaultV7.CardType = inputReportBuffer(4)
-                    ResaultV7.IDConverted7to4 = New Byte(3) {}
+                    ResaultV.ErrorCode = 255
+                    ResaultV.CardType = inputReportBuffer(4)
+                    ResaultV.IDConverted7to4 = New Byte(3) {}
                     ' Byte count converted to bits, e.g. 4 bytes give 32. This is overwritten
                     ' below for type 4.
-                    ResaultV7.UIDLength = 8 * inputReportBuffer(5)
-                    ResaultV7.ID = New Byte(9) {}
+                    ResaultV.UIDLength = 8 * inputReportBuffer(5)
+                    ResaultV.ID = New Byte(9) {}
                     ' Only types 1, 2, 4 and 8 fill ID. Type 3 and unknown types return the new
                     ' 10-byte ID still all zero.
-                    Select Case ResaultV7.CardType
+                    Select Case ResaultV.CardType
                         Case 1
-                            System.Array.Copy(inputReportBuffer, 7, ResaultV7.ID, 0, 4)
-                            Exit Select
+                            System.Array.Copy(inputReportBuffer, 7, ResaultV.ID, 0, 4)
                         Case 4
-                            ResaultV7.FullHIDData = New Byte(4) {}
-                            System.Array.Copy(inputReportBuffer, 7, ResaultV7.FullHIDData, 0, 5)
+                            ResaultV.FullHIDData = New Byte(4) {}
+                            System.Array.Copy(inputReportBuffer, 7, ResaultV.FullHIDData, 0, 5)
                             ' Reply bytes 12..17 go into ID(0..5); bytes 7..11 are kept whole in
                             ' FullHIDData.
-                            System.Array.Copy(inputReportBuffer, 12, ResaultV7.ID, 0, 6)
+                            System.Array.Copy(inputReportBuffer, 12, ResaultV.ID, 0, 6)
                             ' Stays 37 unless bit &H20 of ID(4) is set.
-                            ResaultV7.UIDLength = 37
-                            If ((ResaultV7.ID(4) And &H20) > 0) Then
+                            ResaultV.UIDLength = 37
+                            If ((ResaultV.ID(4) And &H20) > 0) Then
                                 ' The &H20 bit of ID(4) becomes &H1000 after the shift and is
                                 ' masked off by &H7FF. For example, ID(3)=&H08 and ID(4)=&H20 give
                                 ' &H2008 >> 1 = &H1004, And &H7FF = 4, and the next shift gives 2.
-                                Dim UIDVALUE As Integer = ((ResaultV7.ID(3) + (CInt(ResaultV7.ID(4)) << 8)) >> 1) And &H7FF
+                                Dim UIDVALUE As Integer = ((ResaultV.ID(3) + (CInt(ResaultV.ID(4)) << 8)) >> 1) And &H7FF
                                 UIDVALUE = UIDVALUE >> 1
                                 ' Length is 26 plus the number of shifts needed to reach zero.
                                 ' From 2: count 26 gives 1, count 27 gives 0, so the length is 27.
@@ -242,33 +241,28 @@ Public Class Reader
                                 For count As Integer = 26 To 36
                                     UIDVALUE = UIDVALUE >> 1
                                     If UIDVALUE = 0 Then
-                                        ResaultV7.UIDLength = count
+                                        ResaultV.UIDLength = count
                                         Exit For
                                     End If
                                 Next
                             End If
-                            Exit Select
                         Case 8
-                            System.Array.Copy(inputReportBuffer, 7, ResaultV7.ID, 0, 5)
-                            Exit Select
+                            System.Array.Copy(inputReportBuffer, 7, ResaultV.ID, 0, 5)
                         Case 2
                             ' Type 2 only: byte 6 is the Mifare type, bytes 7..10 the four-byte
                             ' form, and bytes 11..20 fill all 10 bytes of ID.
-                            ResaultV7.MifareType = inputReportBuffer(6)
-                            System.Array.Copy(inputReportBuffer, 7, ResaultV7.IDConverted7to4, 0, 4)
-                            System.Array.Copy(inputReportBuffer, 11, ResaultV7.ID, 0, 10)
-                            Exit Select
-                        Case 3
-                            Exit Select
+                            ResaultV.MifareType = inputReportBuffer(6)
+                            System.Array.Copy(inputReportBuffer, 7, ResaultV.IDConverted7to4, 0, 4)
+                            System.Array.Copy(inputReportBuffer, 11, ResaultV.ID, 0, 10)
                     End Select
                 End If
             End If
 
         Catch
             ' Any exception gives 100, including one thrown by the array copies.
-            ResaultV7.ErrorCode = 100
+            ResaultV.ErrorCode = 100
         End Try
-        Return ResaultV7
+        Return ResaultV
     End Function
 
     ''' <summary>
@@ -283,12 +277,12 @@ Public Class Reader
     ''' 1-Comand type;
     ''' 2-Report leanght;
     ''' 3-Comand;
-    ''' 4-Resaultt(0 no error);
+    ''' 4-ResaultV(0 no error);
     ''' 5-Data Lehght;
     ''' 6-41-Data</returns>
     ''' <remarks></remarks>
     Public Function ReadMifareClassicBlock(KeyType As Byte, key() As Byte, Sector As Byte, block As Byte) As ReadBlockResault
-        Dim Resaultt As New ReadBlockResault
+        Dim ResaultV As New ReadBlockResault
         Try
             outputReportBuffer(1) = &H1
             outputReportBuffer(2) = &HF
@@ -316,19 +310,19 @@ Public Class Reader
 
             If CommunicationSuccess Then
                 If inputReportBuffer(2) > &H40 Then
-                    Resaultt.ErrorCode = inputReportBuffer(2)
+                    ResaultV.ErrorCode = inputReportBuffer(2)
                 Else
-                    Resaultt.ErrorCode = 255
-                    Resaultt.BlockData = New Byte(15) {}
+                    ResaultV.ErrorCode = 255
+                    ResaultV.BlockData = New Byte(15) {}
                     ' The 16 block bytes start at reply byte 4.
-                    System.Array.Copy(inputReportBuffer, 4, Resaultt.BlockData, 0, 16)
+                    System.Array.Copy(inputReportBuffer, 4, ResaultV.BlockData, 0, 16)
                 End If
             End If
 
         Catch
-            Resaultt.ErrorCode = 100
+            ResaultV.ErrorCode = 100
         End Try
-        Return Resaultt
+        Return ResaultV
     End Function
     ''' <summary>
     ''' Read data with key from data base with special Access Type
@@ -341,12 +335,12 @@ Public Class Reader
     ''' 1-Comand type;
     ''' 2-Report leanght;
     ''' 3-Comand;
-    ''' 4-Resaultt(0 no error);
+    ''' 4-ResaultV(0 no error);
     ''' 5-Data Lehght;
     ''' 6-41-Data</returns>
     ''' <remarks></remarks>
     Public Function ReadMifareClassicBlockX(KeyType As Byte, AccessType As Byte, Sector As Byte, block As Byte) As ReadBlockResault
-        Dim Resaultt As New ReadBlockResault
+        Dim ResaultV As New ReadBlockResault
         Try
             outputReportBuffer(1) = &H1
             outputReportBuffer(2) = &HF
@@ -373,17 +367,17 @@ Public Class Reader
 
             If CommunicationSuccess Then
                 If inputReportBuffer(2) > &H40 Then
-                    Resaultt.ErrorCode = inputReportBuffer(2)
+                    ResaultV.ErrorCode = inputReportBuffer(2)
                 Else
-                    Resaultt.ErrorCode = 255
-                    Resaultt.BlockData = New Byte(15) {}
-                    System.Array.Copy(inputReportBuffer, 4, Resaultt.BlockData, 0, 16)
+                    ResaultV.ErrorCode = 255
+                    ResaultV.BlockData = New Byte(15) {}
+                    System.Array.Copy(inputReportBuffer, 4, ResaultV.BlockData, 0, 16)
                 End If
             End If
         Catch
-            Resaultt.ErrorCode = 100
+            ResaultV.ErrorCode = 100
         End Try
-        Return Resaultt
+        Return ResaultV
     End Function
     ''' <summary>
     ''' Procedure to write data to  standart Mifare card.
@@ -904,13 +898,13 @@ Public Class Reader
     Public Function CompareTemplates(Template1() As Byte, Template2() As Byte, SecurityLevel As Integer) As MatchResault
         Dim ResaultV As New MatchResault
         Try
-            Dim PeresaultV As Suprema.UFM_STATUS, Match As Boolean
+            Dim Status As Suprema.UFM_STATUS, Match As Boolean
             ' Both template sizes are fixed at 384, so callers must pass templates in that full
             ' 384-byte form.
-            PeresaultV = Matcher.Verify(Template1, MAX_TEMPLATE_SIZE, Template2, MAX_TEMPLATE_SIZE, Match)
+            Status = Matcher.Verify(Template1, MAX_TEMPLATE_SIZE, Template2, MAX_TEMPLATE_SIZE, Match)
             ' The matcher's status value is returned as is; 1 is used only when an exception is
             ' caught here.
-            ResaultV.ErrorCode = PeresaultV
+            ResaultV.ErrorCode = Status
             ResaultV.Match = Match
         Catch
             ResaultV.ErrorCode = 1
@@ -935,20 +929,20 @@ Public Class Reader
     Public Function FindMatch(Template1() As Byte, Template2Array As Byte()(), Timeout As Integer) As FindMatchResault
         Dim ResaultV As New FindMatchResault
         Try
-            Dim PeresaultV As Suprema.UFM_STATUS, Index As Integer
-            Dim TempplateCounter As Integer
+            Dim Status As Suprema.UFM_STATUS, Index As Integer
+            Dim TemplateCount As Integer
             ' Count is the LINQ extension on the jagged array. Nothing throws, and the result is
             ' ErrorCode 1.
-            TempplateCounter = Template2Array.Count
+            TemplateCount = Template2Array.Count
             ' An empty array gives upper bound -1, i.e. a zero-length size array, and 0 is passed
             ' as the count.
-            Dim TemplateSizes(TempplateCounter - 1) As Integer
-            For count As Integer = 0 To TempplateCounter - 1
+            Dim TemplateSizes(TemplateCount - 1) As Integer
+            For count As Integer = 0 To TemplateCount - 1
                 TemplateSizes(count) = MAX_TEMPLATE_SIZE
             Next
-            PeresaultV = Matcher.Identify(Template1, MAX_TEMPLATE_SIZE,
-                                          Template2Array, TemplateSizes, TempplateCounter, Timeout, Index)
-            ResaultV.ErrorCode = PeresaultV
+            Status = Matcher.Identify(Template1, MAX_TEMPLATE_SIZE,
+                                          Template2Array, TemplateSizes, TemplateCount, Timeout, Index)
+            ResaultV.ErrorCode = Status
             ResaultV.MatchIndex = Index
         Catch
             ResaultV.ErrorCode = 1
@@ -1007,11 +1001,11 @@ Public Class Reader
                 End If
             End If
         Catch
-            Return 255
+            Return READER_ID.NA
         End Try
         ' 255 covers no reply, an exception and any other reply, and FindTheHid treats all of them
         ' as no reader.
-        Return 255
+        Return READER_ID.NA
     End Function
 #End Region
 
@@ -1051,13 +1045,13 @@ Public Class Reader
         Dim Index As Integer
         Dim Result As Boolean
 
-        Dim TempDvice As Integer = 63895 'Product ID (&HF997)
-        Dim TempVendor As Integer = 1240  'Vendor ID (&H4D8)
+        Dim ProductID As Integer = 63895 'Product ID (&HF997)
+        Dim VendorID As Integer = 1240  'Vendor ID (&H4D8)
 
         Try
             ' Reset first, so any exit before a successful product-code query reports 255. The
             ' handles and notification of an earlier search are closed before new ones are opened.
-            _AttachedDevice = 255
+            _AttachedDevice = READER_ID.NA
             myDeviceDetected = False
             If hidHandle IsNot Nothing Then If Not hidHandle.IsInvalid Then hidHandle.Close()
             If readHandle IsNot Nothing Then If Not readHandle.IsInvalid Then readHandle.Close()
@@ -1087,7 +1081,7 @@ Public Class Reader
                         hidUSBCSN.DeviceAttributes.Size = Marshal.SizeOf(hidUSBCSN.DeviceAttributes)
                         Result = modHid.HidD_GetAttributes(hidHandle, hidUSBCSN.DeviceAttributes)
                         If (Result = True) Then
-                            If hidUSBCSN.DeviceAttributes.VendorID = TempVendor And hidUSBCSN.DeviceAttributes.ProductID = TempDvice Then
+                            If hidUSBCSN.DeviceAttributes.VendorID = VendorID And hidUSBCSN.DeviceAttributes.ProductID = ProductID Then
                                 myDeviceDetected = True
                                 myDevicePathName = DeviceDetailData
                             Else
@@ -1201,10 +1195,10 @@ Public Class Reader
                     If readHandle IsNot Nothing Then If Not readHandle.IsInvalid Then readHandle.Close()
                     If writeHandle IsNot Nothing Then If Not writeHandle.IsInvalid Then writeHandle.Close()
                     MyDeviceManagement.StopReceivingDeviceNotifications(deviceNotificationHandle)
-                    _AttachedDevice = 255
+                    _AttachedDevice = READER_ID.NA
                     _AttachedDeviceVersion = ""
                     ' 255 and "" tell listeners that the reader is gone.
-                    RaiseEvent USBEvent(Me, New USBEventArgs(255, ""))
+                    RaiseEvent USBEvent(Me, New USBEventArgs(READER_ID.NA, ""))
                     ' Restarts polling so that the reader is found again when it is plugged back
                     ' in.
                     tmrFindHid.Enabled = True
@@ -1234,7 +1228,7 @@ Public Class Reader
                 ' request is sent and the caller's wait runs out its deadline. The search sends its
                 ' own product-code request, so the caller's request and a cleared flag are put back.
                 Dim request() As Byte = CType(outputReportBuffer.Clone(), Byte())
-                myDeviceDetected = (FindTheHid() <> 255)
+                myDeviceDetected = (FindTheHid() <> READER_ID.NA)
                 outputReportBuffer = request
                 CommunicationSuccess = False
             End If
@@ -1359,7 +1353,7 @@ Public Class Reader
         tmrFindHid.Enabled = False
         Try
             ' The timer stays enabled only while no reader is found (255).
-            tmrFindHid.Enabled = (FindTheHid() = 255)
+            tmrFindHid.Enabled = (FindTheHid() = READER_ID.NA)
             If tmrFindHid.Enabled = False Then RaiseEvent USBEvent(Me, New USBEventArgs(_AttachedDevice, _AttachedDeviceVersion))
         Catch ex As Exception
             MsgBox(System.Reflection.MethodBase.GetCurrentMethod.Name + ex.Message)
