@@ -250,7 +250,7 @@ Public Class MDIMain
         RepositoryConfigForm.ShowDialog(Me)
     End Sub
 
-    Private Sub BynRepositoryUpload_Click(sender As Object, e As EventArgs) Handles BtnRepositoryUpload.Click
+    Private Sub BtnRepositoryUpload_Click(sender As Object, e As EventArgs) Handles BtnRepositoryUpload.Click
         Dim UploadForm As New frmUpload()
         UploadForm.ShowDialog(Me)
     End Sub
@@ -345,8 +345,8 @@ Public Class MDIMain
 
 
     Private Sub BtnCheckUpdates_Click(sender As Object, e As EventArgs) Handles BtnCheckUpdates.Click
-        Dim sw As New frmUpdate()
-        sw.ShowDialog()
+        Dim UpdateForm As New frmUpdate()
+        UpdateForm.ShowDialog()
     End Sub
 
     Private Sub btnClose_Click(sender As Object, e As EventArgs) Handles btnClose.Click
@@ -364,19 +364,18 @@ Public Class MDIMain
                     ' leaves AutoCheckLastDate unchanged, so the next start tries again.
                     Case Nothing
                     Case Else
-                        Dim v1() As String
-                        v1 = Split(data, vbLf)
+                        Dim lines() As String = Split(data, vbLf)
                         ' The version is read from the line after "<Version>". If that line is
                         ' missing, FindIndex gives -1 and the first line is parsed instead; a
                         ' parse failure falls to the catch.
-                        If My.Application.Info.Version < New Version(v1(Array.FindIndex(v1, Function(s) s = "<Version>") + 1)) Then
+                        If My.Application.Info.Version < New Version(lines(Array.FindIndex(lines, Function(s) s = "<Version>") + 1)) Then
                             ' Cancel leaves AutoCheckLastDate unchanged, so the prompt returns at
                             ' the next start.
                             Select Case MsgBox(My.Resources.UpdateAvailableMessage1 & vbNewLine & My.Resources.UpdateAvailableMessage2, MsgBoxStyle.YesNoCancel, OEM.SoftwareName)
-                                Case = MsgBoxResult.Yes
+                                Case MsgBoxResult.Yes
                                     BtnCheckUpdates_Click(Nothing, Nothing)
                                     My.Settings.AutoCheckLastDate = Now
-                                Case = MsgBoxResult.No
+                                Case MsgBoxResult.No
                                     My.Settings.AutoCheckLastDate = Now
                             End Select
                         Else
@@ -417,15 +416,15 @@ Public Class MDIMain
             ' the address leaves listWatchedReaders and the door buttons are disabled.
             If rssi < watcher.SignalStrengthFilter.OutOfRangeThresholdInDBm Then
                 listWatchedReaders.RemoveAll(Function(x) x = eventArgs.BluetoothAddress)
-                For Each olv As frmReaders In MdiChildren.OfType(Of frmReaders)()
+                For Each readersForm As frmReaders In MdiChildren.OfType(Of frmReaders)()
                     ' Serial holds the address as 12 upper-case hex digits. Only the first
                     ' frmReaders child is checked, since btnReaders_Click
                     ' reuses a single instance.
-                    If olv.rowReader Is Nothing OrElse olv.rowReader("Serial").ToString <> Hex(eventArgs.BluetoothAddress).PadLeft(12, "0"c) Then Exit For
-                    olv.Invoke(Sub()
-                                   olv.flpBLEButtons.Enabled = False
-                                   olv.btnActivateDoor1.Enabled = False
-                                   olv.btnActivateDoor2.Enabled = False
+                    If readersForm.rowReader Is Nothing OrElse readersForm.rowReader("Serial").ToString <> Hex(eventArgs.BluetoothAddress).PadLeft(12, "0"c) Then Exit For
+                    readersForm.Invoke(Sub()
+                                   readersForm.flpBLEButtons.Enabled = False
+                                   readersForm.btnActivateDoor1.Enabled = False
+                                   readersForm.btnActivateDoor2.Enabled = False
                                End Sub)
                     Exit For
 
@@ -436,12 +435,12 @@ Public Class MDIMain
                 ' absent. Repeat advertisements skip the form update.
                 If Not listWatchedReaders.Contains(eventArgs.BluetoothAddress) Then
                     listWatchedReaders.Add(eventArgs.BluetoothAddress)
-                    For Each olv As frmReaders In MdiChildren.OfType(Of frmReaders)()
-                        If olv.rowReader Is Nothing OrElse olv.rowReader("Serial").ToString <> Hex(eventArgs.BluetoothAddress).PadLeft(12, "0"c) Then Exit For
-                        olv.Invoke(Sub()
-                                       olv.flpBLEButtons.Enabled = True
-                                       olv.btnActivateDoor1.Enabled = True
-                                       olv.btnActivateDoor2.Enabled = True
+                    For Each readersForm As frmReaders In MdiChildren.OfType(Of frmReaders)()
+                        If readersForm.rowReader Is Nothing OrElse readersForm.rowReader("Serial").ToString <> Hex(eventArgs.BluetoothAddress).PadLeft(12, "0"c) Then Exit For
+                        readersForm.Invoke(Sub()
+                                       readersForm.flpBLEButtons.Enabled = True
+                                       readersForm.btnActivateDoor1.Enabled = True
+                                       readersForm.btnActivateDoor2.Enabled = True
 
                                    End Sub)
                         Exit For

@@ -18,8 +18,8 @@ Public Class frmUpdate
         Dim data As String = Await DownloadUpdateFileAsync()
         If data Is Nothing Then Exit Sub
         Try
-            Dim v1() As String = Split(data, vbLf)
-            Dim available As New Version(v1(Array.FindIndex(v1, Function(s) s = "<Version>") + 1))
+            Dim lines() As String = Split(data, vbLf)
+            Dim available As New Version(lines(Array.FindIndex(lines, Function(s) s = "<Version>") + 1))
             lblAvailable.Text = available.ToString
             If My.Application.Info.Version < available Then
                 lblAvailable.Text = My.Resources.UpdateAvailableMessage1 & " " & available.ToString

@@ -202,34 +202,34 @@ Module modConstants
     Friend DesktopReaderTypesList As New List(Of KeyValuePair(Of String, Byte))
 
     ''' <summary>
-    ''' Value 0 means disabled; values 1-6 equal the WiegandTypes members.
+    ''' Value 0 means disabled.
     ''' </summary>
     Friend CardWiegandList As New List(Of KeyValuePair(Of String, Byte)) From {
         New KeyValuePair(Of String, Byte)(My.Resources.Disabled, 0),
-        New KeyValuePair(Of String, Byte)("24 bit", 1),
-        New KeyValuePair(Of String, Byte)("26 bit", 2),
-        New KeyValuePair(Of String, Byte)("32 bit", 3),
-        New KeyValuePair(Of String, Byte)("34 bit", 4),
-        New KeyValuePair(Of String, Byte)("56 bit", 5),
-        New KeyValuePair(Of String, Byte)("58 bit", 6)}
+        New KeyValuePair(Of String, Byte)("24 bit", WiegandTypes.W24bit),
+        New KeyValuePair(Of String, Byte)("26 bit", WiegandTypes.W26bit),
+        New KeyValuePair(Of String, Byte)("32 bit", WiegandTypes.W32bit),
+        New KeyValuePair(Of String, Byte)("34 bit", WiegandTypes.W34bit),
+        New KeyValuePair(Of String, Byte)("56 bit", WiegandTypes.W56bit),
+        New KeyValuePair(Of String, Byte)("58 bit", WiegandTypes.W58bit)}
 
     ''' <summary>
-    ''' Value 0 means disabled; values 1-4 equal the KeypadWiegands members.
+    ''' Value 0 means disabled.
     ''' </summary>
     Friend KeypadWiegandsList As New List(Of KeyValuePair(Of String, Byte)) From {
         New KeyValuePair(Of String, Byte)(My.Resources.Disabled, 0),
-        New KeyValuePair(Of String, Byte)("burst 4 bit", 1),
-        New KeyValuePair(Of String, Byte)("burst 6 bit", 2),
-        New KeyValuePair(Of String, Byte)("burst 8 bit", 3),
-        New KeyValuePair(Of String, Byte)(My.Resources.SelectedCardWiegandType, 4)}
+        New KeyValuePair(Of String, Byte)("burst 4 bit", KeypadWiegands.burst4bit),
+        New KeyValuePair(Of String, Byte)("burst 6 bit", KeypadWiegands.burst6bit),
+        New KeyValuePair(Of String, Byte)("burst 8 bit", KeypadWiegands.burst8bit),
+        New KeyValuePair(Of String, Byte)(My.Resources.SelectedCardWiegandType, KeypadWiegands.Selected_Card_Wiegand_Type)}
 
     ''' <summary>
-    ''' Values equal the CardTypes members, with None shown as disabled.
+    ''' None is shown as disabled.
     ''' </summary>
     Friend CardTypesList As New List(Of KeyValuePair(Of String, Byte)) From {
-        New KeyValuePair(Of String, Byte)(My.Resources.Disabled, 0),
-        New KeyValuePair(Of String, Byte)("EM4100", 1),
-        New KeyValuePair(Of String, Byte)(My.Resources.HIDCompatible, 2)}
+        New KeyValuePair(Of String, Byte)(My.Resources.Disabled, CardTypes.None),
+        New KeyValuePair(Of String, Byte)("EM4100", CardTypes.EM4100),
+        New KeyValuePair(Of String, Byte)(My.Resources.HIDCompatible, CardTypes.HID)}
     ''' <summary>
     ''' Date and Time limits
     ''' </summary>

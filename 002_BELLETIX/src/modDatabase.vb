@@ -2,7 +2,7 @@ Imports System.Data.OleDb
 
 Module modDatabase
 
-    Private Const grepPWD As String = "YOUR_DB_PASSWORD"
+    Private Const DBPassword As String = "YOUR_DB_PASSWORD"
     Friend dbConnection As New OleDbConnection()
     Friend dtUsers As DataTable
     Friend dtReaders As DataTable
@@ -23,7 +23,7 @@ Module modDatabase
     ''' </summary>
     Friend Sub subSetirajConnectionString(dbname As String)
 
-        dbConnection.ConnectionString = "Provider=Microsoft.ACE.OLEDB.12.0;Data Source=" & SitesFolderSlash & dbname & ".accdb;Jet OLEDB:Database Password=" & grepPWD
+        dbConnection.ConnectionString = "Provider=Microsoft.ACE.OLEDB.12.0;Data Source=" & SitesFolderSlash & dbname & ".accdb;Jet OLEDB:Database Password=" & DBPassword
 
     End Sub
 
@@ -166,7 +166,6 @@ Module modDatabase
     End Function
 
     Friend Function fnSetdaUsers() As Boolean
-        Dim i As String
         Try
             daUsers = New OleDbDataAdapter("SELECT * FROM Users", dbConnection)
             daUsers.UpdateCommand = New OleDbCommand("UPDATE Users SET " &
@@ -189,8 +188,7 @@ Module modDatabase
             ' The loop adds the parameters in the order F0, Q0, F1, Q1 and so on, which is the
             ' order of the ? marks in the SET list above. Splitting it into two loops would bind
             ' every value to the wrong column.
-            For jjj As Integer = 0 To 9
-                i = jjj.ToString
+            For i As Integer = 0 To 9
                 daUsers.UpdateCommand.Parameters.Add("@F" & i, OleDbType.VarWChar, -1, "F" & i)
                 daUsers.UpdateCommand.Parameters.Add("@Q" & i, OleDbType.UnsignedTinyInt, 1, "Q" & i)
             Next
@@ -304,8 +302,7 @@ Module modDatabase
                 new_ID = CInt(adapterAccess.SelectCommand.ExecuteScalar)
                 dbConnection.Close()
 
-                adapterAccess.SelectCommand.CommandText = "SELECT * FROM " & tabela.TableName & " WHERE RedBr=" & new_ID & ""
-                new_ID = 0
+                adapterAccess.SelectCommand.CommandText = "SELECT * FROM " & tabela.TableName & " WHERE RedBr=" & new_ID
                 ' This assumes the added row is the last row in the table. That row is removed
                 ' because its RedBr is not the database value, and the refill puts the stored row
                 ' back with its real key.
@@ -338,7 +335,7 @@ Module modDatabase
         Dim cat1Command As System.Data.OleDb.OleDbCommand
 
         ' The file goes in the Database folder under the application directory. The password here
-        ' must match grepPWD, or the new file cannot be opened through the module connection.
+        ' must match DBPassword, or the new file cannot be opened through the module connection.
         cat1ConnectionString = String.Format("Provider=Microsoft.ACE.OLEDB.12.0;Data Source={0}\Database\{1}.accdb;Jet OLEDB:Database Password=YOUR_DB_PASSWORD", My.Application.Info.DirectoryPath, NewSiteName)
         Try
             ' ADOX creates the password-protected file. Create fails if the file already exists,
@@ -359,8 +356,8 @@ Module modDatabase
             cat1Command.ExecuteNonQuery()
             cat1Command.CommandText = "INSERT INTO Sistem (Parameter, Value1) VALUES('Password', 'admin')"
             cat1Command.ExecuteNonQuery()
-            For i0 As Integer = 1 To 3     'These don't get inserted automatically in APP on start,   Record 0 (empty for unknown card) probalby don't need to be added here.
-                cat1Command.CommandText = String.Format("INSERT INTO Sistem (Parameter, Value1) VALUES('Detail{0}', 'Detail{1}')", i0, i0)
+            For i As Integer = 1 To 3     'These don't get inserted automatically in APP on start,   Record 0 (empty for unknown card) probalby don't need to be added here.
+                cat1Command.CommandText = String.Format("INSERT INTO Sistem (Parameter, Value1) VALUES('Detail{0}', 'Detail{1}')", i, i)
                 cat1Command.ExecuteNonQuery()
             Next
 
@@ -414,8 +411,8 @@ Module modDatabase
             cat1Command.ExecuteNonQuery()
             ' All 24 starter holidays are disabled and start and stop on the same date. Enabling
             ' one only requires an update to an existing row.
-            For i0 As Integer = 1 To 24
-                cat1Command.CommandText = String.Format("INSERT INTO Holidays (RedBr, Name, Start, Stop, Enabled) VALUES ({0}, 'H{1}', #01/01/2020#, #01/01/2020#, 0)", i0, i0)
+            For i As Integer = 1 To 24
+                cat1Command.CommandText = String.Format("INSERT INTO Holidays (RedBr, Name, Start, Stop, Enabled) VALUES ({0}, 'H{1}', #01/01/2020#, #01/01/2020#, 0)", i, i)
                 cat1Command.ExecuteNonQuery()
             Next
 
@@ -467,10 +464,10 @@ Module modDatabase
             ' rejected by the database.
             cat1Command.CommandText = "CREATE UNIQUE INDEX Name ON Users (Name) WITH DISALLOW NULL;"
             cat1Command.ExecuteNonQuery()
-            For i0 As Integer = 1 To 100 'Dodano jer stari sajt bez ovoga nije imao K0.Users da prihvata inke! Nema veze sa prijem inkova na starom sajtu? FW> blok read..
+            For i As Integer = 1 To 100 'Dodano jer stari sajt bez ovoga nije imao K0.Users da prihvata inke! Nema veze sa prijem inkova na starom sajtu? FW> blok read..
                 ' The names "U 1" to "U 100" are distinct, which keeps these inserts within the
                 ' unique index on Name.
-                cat1Command.CommandText = String.Format("INSERT INTO Users (RedBr, Name, ValidFrom, ValidTo) VALUES ({0}, 'U {1}', #01/01/2020#, #01/01/2099#)", i0, i0)
+                cat1Command.CommandText = String.Format("INSERT INTO Users (RedBr, Name, ValidFrom, ValidTo) VALUES ({0}, 'U {1}', #01/01/2020#, #01/01/2099#)", i, i)
                 cat1Command.ExecuteNonQuery()
             Next
 

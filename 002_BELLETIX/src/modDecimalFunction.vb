@@ -1,7 +1,3 @@
-Imports System.Security.Cryptography
-Imports System.Security.Cryptography.X509Certificates
-Imports System.Text
-
 Module modDecimalFunction
     Friend Function DecimalToByteArray(dec As Decimal) As Byte()
         Dim bits = Decimal.GetBits(dec)
@@ -14,7 +10,6 @@ Module modDecimalFunction
 
     Friend Function ByteArrayToDecimal(bytes As Byte()) As Decimal
         ReDim Preserve bytes(15)
-        If bytes.Count() <> 16 Then Return Nothing
         Dim bits = New Integer(3) {}
         For i = 0 To 15 Step 4
             bits(i \ 4) = BitConverter.ToInt32(bytes, i)

@@ -1,11 +1,6 @@
-Imports Microsoft.VisualBasic.FileIO
-Imports System.Drawing
 Imports System.Drawing.Imaging
 Imports System.IO
-Imports System.Reflection
-Imports System.Runtime.InteropServices
 Imports System.Security.Cryptography
-Imports System.Security.Cryptography.X509Certificates
 
 Module modFunkcii
 
@@ -22,7 +17,7 @@ Module modFunkcii
     End Function
 
     Friend Function fnCheckNumberKeyKeypress(ByVal X As Integer) As Boolean
-        Return Not ((X > 47) And (X < 58)) And (X <> 8) And (X <> 3) And (X <> 8)
+        Return Not ((X > 47) And (X < 58)) And (X <> 8) And (X <> 3)
     End Function
 
     Public Sub subSaveSettings()
@@ -129,21 +124,21 @@ Module modFunkcii
     End Function
 
     Public Sub LoopTask(milisecondsToRun As Integer)
-        Dim currentTicks As Integer = My.Computer.Clock.TickCount
-        While IsTimeUp(currentTicks, milisecondsToRun)
+        Dim startTicks As Integer = My.Computer.Clock.TickCount
+        While IsTimeLeft(startTicks, milisecondsToRun)
             System.Threading.Thread.Sleep(0)
         End While
     End Sub
 
-    Private Function IsTimeUp(startTicks As Integer, miliseconds As Integer) As Boolean
-        Dim IequalsstartTicks As UInteger = CType((CLng(startTicks) - Int32.MinValue), UInteger)
+    Private Function IsTimeLeft(startTicks As Integer, miliseconds As Integer) As Boolean
+        Dim startUnsigned As UInteger = CType((CLng(startTicks) - Int32.MinValue), UInteger)
         Dim currentTicks As UInteger = (CLng(My.Computer.Clock.TickCount) - Int32.MinValue)
         Dim delta As UInteger
 
-        If IequalsstartTicks <= currentTicks Then
-            delta = (currentTicks - IequalsstartTicks)
+        If startUnsigned <= currentTicks Then
+            delta = (currentTicks - startUnsigned)
         Else
-            delta = (UInteger.MaxValue - (IequalsstartTicks - currentTicks))
+            delta = (UInteger.MaxValue - (startUnsigned - currentTicks))
         End If
         Return (CType(delta, Integer) < miliseconds)
     End Function

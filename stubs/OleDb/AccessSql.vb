@@ -17,7 +17,7 @@ Namespace Global.System.Data.OleDb
         Private Const Opt As RegexOptions = RegexOptions.IgnoreCase Or RegexOptions.Singleline
 
         ''' <summary>The file named by "Data Source=" in an OLE DB connection string, with '\' made '/' off Windows.
-        ''' The Jet OLEDB:Database Password is a program constant (modDatabase.grepPWD) and is not used.</summary>
+        ''' The Jet OLEDB:Database Password is a program constant (modDatabase.DBPassword) and is not used.</summary>
         Friend Shared Function FileOf(connectionString As String) As String
             Dim b As New DbConnectionStringBuilder With {.ConnectionString = connectionString}
             Dim o As Object = Nothing
