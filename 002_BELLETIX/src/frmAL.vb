@@ -221,12 +221,11 @@ Public Class frmAL
                 'readers update
                 Dim list = New List(Of String)
                 For Each r As DataGridViewRow In dgvReaders.Rows
-                    'relej 1 = 21, 2 = 42
                     Dim i As Byte = 0
-                    ' Both relays give 21 + 42 = 63. The two masks share no bit, so ShowDetails
+                    ' The two masks share no bit, so ShowDetails
                     ' can test each one with And.
-                    If r.Cells("colRelay1").Value Then i += 21
-                    If r.Cells("colRelay2").Value Then i += 42
+                    If r.Cells("colRelay1").Value Then i += Permissions.Relay1All
+                    If r.Cells("colRelay2").Value Then i += Permissions.Relay2All
 
                     'u svaki slučaj spremi svakog da se nadje u dbase
                     list.Add(r.Cells("colReadersRedBr").Value.ToString & "|" & i.ToString)
@@ -462,8 +461,8 @@ Public Class frmAL
                         ' pair with Value 0 and both relays show unchecked.
                         Dim f As KeyValuePair(Of Integer, Byte) = list.Find(Function(X) X.Key = CInt(r.Cells("colReadersRedBr").Value))
                         If Not IsNothing(f) Then relay_byte = f.Value
-                        r.Cells("colRelay1").Value = (relay_byte And 21) > 0
-                        r.Cells("colRelay2").Value = (relay_byte And 42) > 0
+                        r.Cells("colRelay1").Value = (relay_byte And Permissions.Relay1All) > 0
+                        r.Cells("colRelay2").Value = (relay_byte And Permissions.Relay2All) > 0
                     Next
                 End If
             End If

@@ -14,7 +14,7 @@ Public Class frmAddSite
 		btnExit.Text = My.Resources.CloseX
 	End Sub
 
-    Private Sub frmSites_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+    Private Sub frmAddSite_Load(sender As Object, e As EventArgs) Handles MyBase.Load
 
 		subShowSites()
 
@@ -27,12 +27,12 @@ Public Class frmAddSite
 		Try
 			Dim files As String() = IO.Directory.GetFiles(SitesFolder, "*.accdb", SearchOption.TopDirectoryOnly)
 			For Each iFile In files
-				Dim SiteName1 = Replace(System.IO.Path.GetFileName(iFile), ".accdb", "")
+				Dim FileSiteName = Replace(System.IO.Path.GetFileName(iFile), ".accdb", "")
 				' The current site and the system database are left out, so neither can be picked
 				' here.
-				If SiteName1 = SiteName Or SiteName1 = "BTSistem" Then
+				If FileSiteName = SiteName Or FileSiteName = "BTSistem" Then
 				Else
-					ListSites.Items.Add(SiteName1)
+					ListSites.Items.Add(FileSiteName)
 				End If
 			Next
 			If ListSites.Items.Count > 0 Then ListSites.SelectedIndex = 0

@@ -16,7 +16,7 @@ Public Class frmDeleteSite
         btnExit.Text = My.Resources.Resources.ExitX
     End Sub
 
-    Private Sub frmSites_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+    Private Sub frmDeleteSite_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         subShowSites()
     End Sub
 

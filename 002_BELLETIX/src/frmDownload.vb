@@ -19,10 +19,9 @@ Public Class frmDownload
         colLocalDate.HeaderText = My.Resources.LocalDBDate
         btnOpenLocalFolder.Text = My.Resources.OpenLocalDBFolder
         btnOpenRepositoryFolder.Text = My.Resources.OpenRepositoryFolder
-        btnOpenLocalFolder.Text = My.Resources.OpenLocalDBFolder
         btnClose.Text = My.Resources.CloseX
     End Sub
-    Private Sub frmUpdate_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+    Private Sub frmDownload_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         fswRepositary.Path = SyncOptions.Folder
 
         fswLocal.Path = Path.GetFullPath(LocalDBPath)

@@ -135,38 +135,38 @@ Public Class frmHolidays
     End Sub
 
     Private Sub btnTemplate_Click(sender As Object, e As EventArgs) Handles btnTemplate.Click
-        Dim ltmp As List(Of stHolidays)
+        Dim templateHolidays As List(Of stHolidays)
 
         ' Matches the combo text against the same resource strings added in the constructor. Any
         ' other text leaves the grid untouched.
         Select Case cbHolidayTemplate.Text
             Case My.Resources.France
-                ltmp = HolidayFrance
+                templateHolidays = HolidayFrance
             Case My.Resources.Holland
-                ltmp = HolidayHolland
+                templateHolidays = HolidayHolland
             Case My.Resources.Germany
-                ltmp = HolidayGerman
+                templateHolidays = HolidayGerman
             Case Else
                 Exit Sub
         End Select
 
-        For i = 0 To ltmp.Count - 1
+        For i = 0 To templateHolidays.Count - 1
             ' Rows are looked up by primary key, so dtHolidays must hold rows keyed 1 to 24. Find
             ' returns Nothing for a missing key, and the next line would then throw.
             Dim row As DataRow = dtHolidays.Rows.Find(i + 1)
             ' 2 is the "repeat each year" value in the Enabled combo table built in the
             ' constructor, so template holidays come in active.
             row("Enabled") = 2
-            row("Name") = ltmp(i).HolName
+            row("Name") = templateHolidays(i).HolName
             ' Only day and month come from the template; the year is always the current one.
-            row("Start") = DateSerial(Now.Year, ltmp(i).StartMonth, ltmp(i).StartDay)
-            row("Stop") = DateSerial(Now.Year, ltmp(i).StopMonth, ltmp(i).StopDay)
+            row("Start") = DateSerial(Now.Year, templateHolidays(i).StartMonth, templateHolidays(i).StartDay)
+            row("Stop") = DateSerial(Now.Year, templateHolidays(i).StopMonth, templateHolidays(i).StopDay)
         Next
-        If ltmp.Count <= 23 Then
+        If templateHolidays.Count <= 23 Then
             ' Resets every row after the template's last entry up to key 24. For example, Germany
             ' has 16 entries, so rows 1-16 are filled and rows 17-24 are reset; France (12) resets
             ' rows 13-24.
-            For i = ltmp.Count To 23
+            For i = templateHolidays.Count To 23
                 Dim row As DataRow = dtHolidays.Rows.Find(i + 1)
                 row("Enabled") = 0
                 ' Placeholder names follow the key, so row 17 becomes "H17".
@@ -265,8 +265,6 @@ Public Class frmHolidays
         'Create a MemoryStream
         Dim ms As MemoryStream = New MemoryStream()
 
-        'Initialize the SfDataGrid to pdf document
-        Dim exportToPdfDocument = New Syncfusion.Pdf.PdfDocument()
         'Save the document into stream.
         dgHolidays.ExportToPdf().Save(ms)
         ' The document must be loaded before PageCount is read below.

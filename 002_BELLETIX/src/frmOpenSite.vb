@@ -25,7 +25,7 @@ Public Class frmOpenSite
         btnExit.Text = My.Resources.Cancel
     End Sub
 
-    Private Sub frmSites_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub frmOpenSite_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         ' The auto-open runs on Load, so with one site the dialog closes with OK before the user
         ' can act.
         subShowSites()

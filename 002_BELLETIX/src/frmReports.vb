@@ -100,7 +100,7 @@ Public Class frmReports
                     ' DBNull. For codes 18 to 24 an unknown user shows blank, while for 8, 9, 12
                     ' and 13 an unknown user shows as Administrator.
                     Select Case eventIndex
-                        Case 18 To 24
+                        Case EventCodes.AccessGranted To EventCodes.AccessGrantedNoRelayAssigned
                             ' User ids are narrowed to Byte, so an id above 255 fails here and the
                             ' row is dropped.
                             usrID = CType(dbReader.Item("UserX"), Byte)
@@ -112,19 +112,19 @@ Public Class frmReports
                             dRow.Item("Relay1Action") = RelayOperationTranslated(CType(dbReader.Item("Relay1Action"), Byte))
                             dRow.Item("Relay2Action") = RelayOperationTranslated(CType(dbReader.Item("Relay2Action"), Byte))
                             dRow.Item("AccessType") = AccessTypesTranslated(CType(dbReader.Item("AccessType"), Byte))
-                        Case 3
+                        Case EventCodes.PushButton
                             dRow.Item("Relay1Action") = RelayOperationTranslated(CType(dbReader.Item("Relay1Action"), Byte))
                             dRow.Item("Relay2Action") = RelayOperationTranslated(CType(dbReader.Item("Relay2Action"), Byte))
-                        Case 7
+                        Case EventCodes.Blocked_30_Second
                             dRow.Item("AccessType") = AccessTypesTranslated(CType(dbReader.Item("AccessType"), Byte))
-                        Case 8, 9
+                        Case EventCodes.Added_User, EventCodes.Deleted_User
                             usrID = CType(dbReader.Item("UserX"), Byte)
                             If dtUsers.Rows.Find(usrID) Is Nothing Then
                                 dRow.Item("UserX") = My.Resources.Administrator
                             Else
                                 dRow.Item("UserX") = dtUsers.Rows.Find(usrID).Item("Name").ToString
                             End If
-                        Case 12, 13
+                        Case EventCodes.App_Login, EventCodes.App_Logout
                             usrID = CType(dbReader.Item("UserX"), Byte)
                             If dtUsers.Rows.Find(usrID) Is Nothing Then
                                 dRow.Item("UserX") = My.Resources.Administrator
@@ -238,8 +238,7 @@ Public Class frmReports
 
     Private Sub PdfHeaderFooterEventHandler(sender As Object, e As Syncfusion.WinForms.DataGridConverter.Events.PdfHeaderFooterEventArgs)
         Dim font As PdfFont = New PdfStandardFont(PdfFontFamily.TimesRoman, 14, PdfFontStyle.Regular)
-        Dim pdfPage = e.PdfPage
-        Dim width = pdfPage.GetClientSize().Width
+        Dim width = e.PdfPage.GetClientSize().Width
         ' The header band is 38 points high and spans the page's client width. The text starts 70
         ' points from the left.
         Dim pageTemplate As PdfPageTemplateElement = New PdfPageTemplateElement(width, 38)
@@ -256,10 +255,8 @@ Public Class frmReports
         Dim pdfViewer As PdfDocumentView = New PdfDocumentView()
         ' Declares a new MemoryStream
         Dim stream As MemoryStream = New MemoryStream()
-        ' new Instance for Pdf Document
-        Dim pdfDocument As PdfDocument = New PdfDocument()
         ' Convert DataGrid control to PDF Document
-        pdfDocument = dgReport.ExportToPdf()
+        Dim pdfDocument As PdfDocument = dgReport.ExportToPdf()
         ' Saves the document to stream
         pdfDocument.Save(stream)
         ' Loads the document for PDF Viewer and Print the document.

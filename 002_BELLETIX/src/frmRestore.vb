@@ -92,7 +92,7 @@ Public Class frmRestore
         Close()
     End Sub
 
-    Private Sub btnOpenRepositoryFolder_Click(sender As Object, e As EventArgs) Handles btnOpenBackupFolder.Click
+    Private Sub btnOpenBackupFolder_Click(sender As Object, e As EventArgs) Handles btnOpenBackupFolder.Click
 
         Process.Start("explorer.exe", RepositoryBackupFolder)
 

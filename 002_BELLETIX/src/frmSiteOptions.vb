@@ -40,8 +40,7 @@ Public Class frmSiteOptions
 
     Private Sub btnChangePassword_Click(sender As Object, e As EventArgs) Handles btnChangePassword.Click
         Using frmChngKey = New frmChangePairingKey
-            Dim chngKey = frmChngKey.ShowDialog
-            If chngKey = DialogResult.OK Then
+            If frmChngKey.ShowDialog = DialogResult.OK Then
                 If dtSistem.Rows.Find("Password")("Value1").ToString <> frmChngKey.txtPasswordSite.Text Then
                     MsgBox(My.Resources.IncorrectPassword)
                     Exit Sub

@@ -21,7 +21,7 @@ Public Class frmUpload
     btnClose.Text = My.Resources.CloseX
   End Sub
 
-  Private Sub frmCommit_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+  Private Sub frmUpload_Load(sender As Object, e As EventArgs) Handles MyBase.Load
     Me.Cursor = Cursors.WaitCursor
     Try
       Dim acc As String() = Directory.GetFiles(LocalDBPath, "*.accdb", SearchOption.TopDirectoryOnly)
