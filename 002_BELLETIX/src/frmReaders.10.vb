@@ -4,7 +4,7 @@ Imports Windows.Devices.Bluetooth.GenericAttributeProfile
 
 ''' <summary>
 ''' The Bluetooth members the commands of frmReaders.3 to .9 call: connection housekeeping, the
-''' login (key exchange, see modBLE), the write, and the reader commands that were missing. Every
+''' login (key exchange, see modBLE), the write, and the reader commands. Every
 ''' function returns 255 when the reader did it, else an error code shown as BLEError&lt;code&gt;:
 ''' 7 exception, 10 write refused, 13 reply to another command, 14 no reply in time, or the
 ''' reader's own status (3 wrong pairing key or password, 8 invalid parameter, ...).

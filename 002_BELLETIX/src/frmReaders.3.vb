@@ -14,10 +14,6 @@ Imports System.Runtime.InteropServices.WindowsRuntime
 Partial Public Class frmReaders
     Inherits System.Windows.Forms.Form
 
-#Region "Variables"
-
-#End Region
-
     Private Sub Characteristic_ValueChanged(sender As GattCharacteristic, args As GattValueChangedEventArgs)
 
         ' Statics keep the partial frame and its length across notifications, so a frame can
@@ -28,12 +24,12 @@ Partial Public Class frmReaders
         Try
             ' The frame buffer itself is the lock, the same object for every notification.
             SyncLock recData
-                Dim reader() As Byte = New Byte(CInt(args.CharacteristicValue.Length) - 1) {}
-                CryptographicBuffer.CopyToByteArray(args.CharacteristicValue, reader)
+                Dim chunk() As Byte = New Byte(CInt(args.CharacteristicValue.Length) - 1) {}
+                CryptographicBuffer.CopyToByteArray(args.CharacteristicValue, chunk)
                 ' A status of 0 means a new frame starts with this notification, so leftover bytes
                 ' are dropped.
                 If RxStatus = 0 Then recData.Clear()
-                recData.AddRange(reader)
+                recData.AddRange(chunk)
                 ' The length is read only at frame start, so the first notification must hold at
                 ' least 3 bytes. Otherwise the index throws and the Catch resets the status to 0.
                 If RxStatus = 0 Then iLength = recData(1) + (CInt(recData(2)) << 8)
@@ -44,12 +40,11 @@ Partial Public Class frmReaders
                 If recData.Count >= iLength + 4 Then
                     ReDim ReceivedData(iLength - 1)
                     recData.CopyTo(3, ReceivedData, 0, iLength)
-                    ' Type 173 is decrypted with PrivateKey and 174 with SessionKey. Any other
-                    ' type keeps its payload as received.
+                    ' Any other frame type keeps its payload as received.
                     Select Case recData(0)
-                        Case 173
+                        Case BleFramePrivateKey
                             ReceivedData = fnDecrypt(ReceivedData, PrivateKey)
-                        Case 174
+                        Case BleFrameSessionKey
                             ReceivedData = fnDecrypt(ReceivedData, SessionKey)
                     End Select
                     ' The checksum is computed over the payload after decryption, not over the
@@ -119,7 +114,7 @@ Partial Public Class frmReaders
         End If
         flpBLEButtons.Enabled = False
         Cursor = Cursors.WaitCursor
-        Dim ReceivedData(0) As Integer 'Return Code, Device Type
+        Dim DeviceInfo(0) As Integer 'Return Code, Device Type
         Try
             ' 255 means success from every step. A failed first connect gets one retry after a
             ' disconnect and a 500 ms wait.
@@ -132,17 +127,17 @@ Partial Public Class frmReaders
             If Response = 255 Then Response = Await Login()
             If Response = 255 Then
                 ' Element 0 is the return code and element 1 is the reader type.
-                ReceivedData = Await GetDeviceProperties()
-                Response = ReceivedData(0)
+                DeviceInfo = Await GetDeviceProperties()
+                Response = DeviceInfo(0)
             End If
             ' The link is closed before any message box, so the reader is not held open while the
             ' user reads the result.
             Disconnect()
             If Response = 255 Then
-                If CByte(ComboReaderType.SelectedValue) = CByte(ReceivedData(1)) Then
+                If CByte(ComboReaderType.SelectedValue) = CByte(DeviceInfo(1)) Then
                     MsgBox(My.Resources.ReaderMatchType)
                 Else
-                    ComboReaderType.SelectedValue = CByte(ReceivedData(1))
+                    ComboReaderType.SelectedValue = CByte(DeviceInfo(1))
                     MsgBox(My.Resources.ReaderNotMatchType)
                 End If
             Else
@@ -186,7 +181,7 @@ Partial Public Class frmReaders
             End If
             If Response = 255 Then Response = Await Login()
             ' The button's Tag carries the door number, so one handler serves both buttons.
-            If Response = 255 Then Response = Await OpenCloseDoor(17, CByte(CurrentButton.Tag), 0)
+            If Response = 255 Then Response = Await OpenCloseDoor(BleCmdPulseRelay, CByte(CurrentButton.Tag), 0)
             Disconnect()
             If Response = 255 Then
                 MsgBox(My.Resources.RelayActivated)
@@ -230,7 +225,7 @@ Partial Public Class frmReaders
             End If
             If Response = 255 Then Response = Await Login()
             ' Same sequence as the relay pulse. Only the arguments passed to OpenCloseDoor differ.
-            If Response = 255 Then Response = Await OpenCloseDoor(18, CByte(CurrentButton.Tag), 1)
+            If Response = 255 Then Response = Await OpenCloseDoor(BleCmdHoldRelay, CByte(CurrentButton.Tag), 1)
             Disconnect()
             If Response = 255 Then
                 MsgBox(My.Resources.RelayActivated)

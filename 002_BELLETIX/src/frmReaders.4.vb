@@ -20,8 +20,8 @@ Partial Public Class frmReaders
         ElseIf Not listWatchedReaders.Contains(Val("&H" & txtReaderSerial.Text)) Then
             MsgBox(My.Resources.ReaderNotOnline)
         Else
-            Dim btnLockDoor As Button = CType(sender, Button)
-            btnLockDoor.Enabled = False
+            Dim CurrentButton As Button = CType(sender, Button)
+            CurrentButton.Enabled = False
             Cursor = Cursors.WaitCursor
             Dim retVal As Integer
             Try
@@ -39,7 +39,7 @@ Partial Public Class frmReaders
                     retVal = Await Login()
                 End If
                 If retVal = 255 Then
-                    retVal = Await OpenCloseDoor(18, CType(btnLockDoor.Tag, Byte), 0)
+                    retVal = Await OpenCloseDoor(BleCmdHoldRelay, CType(CurrentButton.Tag, Byte), 0)
                 End If
                 ' The link is dropped before any message box, so it is not held open while the
                 ' dialog waits.
@@ -55,7 +55,7 @@ Partial Public Class frmReaders
                 Disconnect()
                 MsgBox(MethodBase.GetCurrentMethod().Name & ", Exception:  ," & ex.Message)
             End Try
-            btnLockDoor.Enabled = True
+            CurrentButton.Enabled = True
             Cursor = Cursors.Default
         End If
     End Sub

@@ -219,7 +219,7 @@ Partial Public Class frmReaders
             data.AddRange(Encoding.ASCII.GetBytes(u("PIN").ToString.PadRight(6, ChrW(0))).Take(6))
             rc = Await CommandAsync(BleCmdUploadUser, data.ToArray)
             For f = 0 To 9
-                If rc = 255 AndAlso CInt(u("Q" & f)) = 201 Then
+                If rc = 255 AndAlso CInt(u("Q" & f)) = TemplateTypes.DP Then
                     Dim template = Array.ConvertAll(Split(u("F" & f).ToString, ","), Function(q) CByte(q))
                     rc = Await CommandAsync(BleCmdUploadFinger, id.Concat({CByte(f)}).Concat(BitConverter.GetBytes(CUShort(template.Length))).Concat(template).ToArray)
                 End If

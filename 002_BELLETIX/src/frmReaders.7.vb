@@ -10,8 +10,8 @@ Partial Public Class frmReaders
 
 #Region "BLE Firmware"
     ''' <summary>
-    ''' Returns 255 on success; any other value is an error code shown through the BLEError resource
-    ''' of the same number.
+    ''' Restarts the reader and sends the chosen firmware file; a failure is shown through the
+    ''' BLEError resource of its code.
     ''' </summary>
     Private Async Sub btnFirmwareUpdate_Click(sender As Object, e As EventArgs) Handles btnFirmwareUpdate.Click
         ' Both keys must be exactly 8 characters long.
@@ -30,8 +30,8 @@ Partial Public Class frmReaders
             MsgBox(My.Resources.ReaderNotOnline)
             Return
         End If
-        Dim OpenFileDialog1 As New OpenFileDialog
-        With OpenFileDialog1
+        Dim dlgFirmware As New OpenFileDialog
+        With dlgFirmware
             ' A missing file is not refused here; reading it below throws and is reported by the
             ' Catch.
             .CheckFileExists = False
@@ -72,7 +72,7 @@ Partial Public Class frmReaders
             If retVal = 255 Then
                 Dim FirmwareCode As List(Of String)
                 ' An empty file makes FirmwareCode(0) throw, which the Catch reports.
-                FirmwareCode = File.ReadAllLines(OpenFileDialog1.FileName).ToList
+                FirmwareCode = File.ReadAllLines(dlgFirmware.FileName).ToList
                 ' The first line starts the update. The remaining lines are sent as blocks.
                 retVal = Await StartFirmwareUpdate(FirmwareCode(0))
                 If retVal = 255 Then
@@ -109,7 +109,6 @@ Partial Public Class frmReaders
                 '-----------------------------------------------------------------------------------
                 'Connect to a BLE device by passing the 48-bit Bluetooth address to FromBluetoothAddressAsync(UInt64).
                 'Bluetooth addresses are Big-Endian. If the address below is wrong, the device was not found.
-                'You can hard-code the address here, or you can use the DeviceInformation class to 
                 SelectedBluetoothLeDevice = Await Windows.Devices.Bluetooth.BluetoothLEDevice.FromBluetoothAddressAsync(Convert.ToUInt64(txtReaderSerial.Text, 16))
                 If SelectedBluetoothLeDevice Is Nothing Then
                     Return 2
@@ -171,8 +170,6 @@ Partial Public Class frmReaders
                 Else
                     Return 10
                 End If
-                ' BT_Code: Get all the child characteristics of a service. Use the cache mode to specify uncached characteristics only 
-                ' and the new Bluetooth UUID object.
                 Dim characteristicResult2 = Await SelectedService.GetCharacteristicsForUuidAsync(WriteGUID)
                 If characteristicResult2.Status = Windows.Devices.Bluetooth.GenericAttributeProfile.GattCommunicationStatus.Success Then
                     ' BT_Code: Initialize the selected Characteristic variable.

@@ -40,20 +40,19 @@ Partial Public Class frmReaders
 
             tmpList.Add(&H0)
             tmpList.Add(&H0)
-            ' RandomNumber is a Short that is advanced before every command and sent as two bytes
+            ' RandomNumber is advanced before every command and sent as four bytes
             ' in the plaintext, so consecutive frames carry different plaintext.
-            RandomNumber += 4S
+            RandomNumber += 4
             tmpList.AddRange(BitConverter.GetBytes(RandomNumber))
 
-            Dim bytTmp() As Byte = tmpList.ToArray
             ' The checksum covers the plaintext, not the ciphertext, and is sent after the
             ' ciphertext.
-            Dim bytChecksum As Byte = FnChecksum(bytTmp)
+            Dim bytChecksum As Byte = FnChecksum(tmpList.ToArray)
             Dim Encr() As Byte = fnEncrypt(tmpList.ToArray, SessionKey)
             tmpList.Clear()
             'transaction
-            tmpList.Add(&HAE)
-            ' The frame is laid out as &HAE, two header bytes, the ciphertext, then the checksum.
+            tmpList.Add(BleFrameSessionKey)
+            ' The frame is laid out as BleFrameSessionKey, two header bytes, the ciphertext, then the checksum.
             tmpList.AddRange({&HB0, &H0})
             tmpList.AddRange(Encr)
             tmpList.Add(bytChecksum)
@@ -61,9 +60,8 @@ Partial Public Class frmReaders
             ' RxStatus is cleared before sending, so a reply left over from an earlier command
             ' cannot end the wait below.
             RxStatus = 0
-            ' Only this frame is split, into writes of at most 155 bytes sent 500 ms apart; the
-            ' other commands go out in a single write.
-            Dim Chunks As List(Of List(Of Byte)) = SplitIntoChunks(tmpList, 155)
+            ' This frame is split here into writes of at most BleChunkSize bytes, sent 500 ms apart.
+            Dim Chunks As List(Of List(Of Byte)) = SplitIntoChunks(tmpList, BleChunkSize)
             Dim imax As Integer = Chunks.Count - 1
             For i = 0 To imax
                 Await WriteBufferToSelectedCharacteristicAsync(Chunks(i).ToArray)
@@ -103,14 +101,13 @@ Partial Public Class frmReaders
             Dim tmpList As New List(Of Byte) From {&H24, &H1}
             ' AO is appended without any check, so the frame length follows its length.
             tmpList.AddRange(AO)
-            RandomNumber += 4S
+            RandomNumber += 4
             tmpList.AddRange(BitConverter.GetBytes(RandomNumber))
-            Dim bytTmp() As Byte = tmpList.ToArray
-            Dim bytChecksum As Byte = FnChecksum(bytTmp)
+            Dim bytChecksum As Byte = FnChecksum(tmpList.ToArray)
             Dim Encr() As Byte = fnEncrypt(tmpList.ToArray, SessionKey)
             tmpList.Clear()
             'transaction
-            tmpList.Add(&HAE)
+            tmpList.Add(BleFrameSessionKey)
             tmpList.AddRange({&H10, &H0})
             tmpList.AddRange(Encr)
             tmpList.Add(bytChecksum)
@@ -144,7 +141,7 @@ Partial Public Class frmReaders
             Dim tmpList As New List(Of Byte) From {&H26, &H1}
             Dim tzCurrent As TimeZoneInfo = TimeZoneInfo.Local
             If Not tzCurrent.SupportsDaylightSavingTime Then
-                ' Nine zero bytes stand in for the rule, so the payload keeps the same 14 byte
+                ' Nine zero bytes stand in for the rule, so the payload keeps the same 16 byte
                 ' length as when a rule is sent.
                 tmpList.AddRange({&H0, &H0, &H0, &H0, &H0, &H0, &H0, &H0, &H0})
             Else
@@ -184,14 +181,13 @@ Partial Public Class frmReaders
                 If tmpList.Count = 2 Then tmpList.AddRange({&H0, &H0, &H0, &H0, &H0, &H0, &H0, &H0, &H0})
             End If
             tmpList.Add(&H0)
-            RandomNumber += 4S
+            RandomNumber += 4
             tmpList.AddRange(BitConverter.GetBytes(RandomNumber))
-            Dim bytTmp() As Byte = tmpList.ToArray
-            Dim bytChecksum As Byte = FnChecksum(bytTmp)
+            Dim bytChecksum As Byte = FnChecksum(tmpList.ToArray)
             Dim Encr() As Byte = fnEncrypt(tmpList.ToArray, SessionKey)
             tmpList.Clear()
             'transaction
-            tmpList.Add(&HAE)
+            tmpList.Add(BleFrameSessionKey)
             tmpList.AddRange({&H10, &H0})
             tmpList.AddRange(Encr)
             tmpList.Add(bytChecksum)
@@ -223,17 +219,16 @@ Partial Public Class frmReaders
 
     Public Async Function DeleteAllEvents() As Task(Of Integer)
         Try
-            ' Command &H22 is followed by &H1 and ten zero bytes, giving 14 bytes with the
+            ' Command &H22 is followed by &H1 and ten zero bytes, giving 16 bytes with the
             ' counter, the same length as the DST payload.
             Dim tmpList As New List(Of Byte) From {&H22, &H1, &H0, &H0, &H0, &H0, &H0, &H0, &H0, &H0, &H0, &H0}
-            RandomNumber += 1S
+            RandomNumber += 1
             tmpList.AddRange(BitConverter.GetBytes(RandomNumber))
-            Dim bytTmp() As Byte = tmpList.ToArray
-            Dim bytChecksum As Byte = FnChecksum(bytTmp)
+            Dim bytChecksum As Byte = FnChecksum(tmpList.ToArray)
             Dim Encr() As Byte = fnEncrypt(tmpList.ToArray, SessionKey)
             tmpList.Clear()
             'transaction
-            tmpList.Add(&HAE)
+            tmpList.Add(BleFrameSessionKey)
             tmpList.AddRange({&H10, &H0})
             tmpList.AddRange(Encr)
             tmpList.Add(bytChecksum)
@@ -269,14 +264,13 @@ Partial Public Class frmReaders
         Try
             ' This uses the same layout as DeleteAllEvents, with command &H1D.
             Dim tmpList As New List(Of Byte) From {&H1D, &H1, &H0, &H0, &H0, &H0, &H0, &H0, &H0, &H0, &H0, &H0}
-            RandomNumber += 5S
+            RandomNumber += 5
             tmpList.AddRange(BitConverter.GetBytes(RandomNumber))
-            Dim bytTmp() As Byte = tmpList.ToArray
-            Dim bytChecksum As Byte = FnChecksum(bytTmp)
+            Dim bytChecksum As Byte = FnChecksum(tmpList.ToArray)
             Dim Encr() As Byte = fnEncrypt(tmpList.ToArray, SessionKey)
             tmpList.Clear()
             'transaction
-            tmpList.Add(&HAE)
+            tmpList.Add(BleFrameSessionKey)
             tmpList.AddRange({&H10, &H0})
             tmpList.AddRange(Encr)
             tmpList.Add(bytChecksum)

@@ -13,7 +13,7 @@ Partial Public Class frmReaders
 
             'Send without response
             Dim Buffer As New List(Of Byte)
-            Buffer.AddRange({&HA0, &H12, &H0, &H1A, &H1})
+            Buffer.AddRange({BleFrameClear, &H12, &H0, &H1A, &H1})
             ' 27 is &H1A + &H1, so the checksum covers the command byte, the 1 that follows it,
             ' and the data bytes.
             Dim Check As Integer = 27
@@ -73,7 +73,7 @@ Partial Public Class frmReaders
                 If lines.Count - a < BlockSize Then
                     BlockSize = lines.Count - a
                 End If
-                Buffer.Add(&HA0)
+                Buffer.Add(BleFrameClear)
                 ' Byte arithmetic, e.g. seven 43-character lines give 3 + 7*21 = 150. Above 255 it
                 ' overflows, is caught, and returns 7.
                 Dim Length As Byte = 3
@@ -82,7 +82,7 @@ Partial Public Class frmReaders
                 Next
                 Buffer.AddRange({Length, &H0, &H1B, &H1, BlockSize})
                 ' 28 is &H1B + &H1, and the block count is part of the sum.
-                Dim Check As Integer = 28 + CByte(BlockSize)
+                Dim Check As Integer = 28 + BlockSize
                 For c = a To a + BlockSize - 1
                     For b = 2 To lines(c).Length Step 2
                         Dim Bt As Byte = Convert.ToByte(Mid(lines(c), b, 2), 16)
@@ -148,7 +148,7 @@ Partial Public Class frmReaders
             'Send without response
             RxStatus = 0
             Await WriteBufferToSelectedCharacteristicAsync(
-                                New Byte() {&HA0, &H2, &H0, &H1C, &H1, &H1D})
+                                New Byte() {BleFrameClear, &H2, &H0, &H1C, &H1, &H1D})
 
             tmrWait.Interval = 5000
             tmrWait.Start()
