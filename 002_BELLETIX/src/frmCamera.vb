@@ -7,12 +7,12 @@ Imports Camera_NET
 Public Class frmCamera
     Inherits Form
 
-    Private ReadOnly Owner1 As frmUsers
+    Private ReadOnly UsersForm As frmUsers
     Private ReadOnly cameraControl As New CameraControl With {.Dock = DockStyle.Fill}
     Private WithEvents btnSave As New Button With {.Dock = DockStyle.Bottom, .Image = My.Resources.imgWebcam, .ImageAlign = ContentAlignment.MiddleLeft}
 
     Sub New(owner As frmUsers)
-        Owner1 = owner
+        UsersForm = owner
         Me.Text = OEM.SoftwareName
         Me.ClientSize = New Size(480, 400)
         Me.StartPosition = FormStartPosition.CenterParent
@@ -33,7 +33,7 @@ Public Class frmCamera
     End Sub
 
     Private Sub btnSave_Click(sender As Object, e As EventArgs) Handles btnSave.Click
-        If cameraControl.CameraCreated Then Owner1.subInsertImageToUser(cameraControl.SnapshotSourceImage())
+        If cameraControl.CameraCreated Then UsersForm.subInsertImageToUser(cameraControl.SnapshotSourceImage())
         Close()
     End Sub
 

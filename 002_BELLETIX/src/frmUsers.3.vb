@@ -54,15 +54,15 @@ Partial Public Class frmUsers
                 ' Relay 1 uses bits 0 and 2 (&H5) and relay 2 uses bits 1 and 3 (&HA) of the same
                 ' byte, and Save adds the two values back together. Example: 3 gives relay 1 key 1
                 ' and relay 2 key 2.
-                DirectCast(Me.Controls.Find("ComboFinger" & i.ToString & "Relay1", True).OfType(Of ComboBox).FirstOrDefault, ComboBox).Text = dicActions1(byteOps(i) And &H5)
-                DirectCast(Me.Controls.Find("ComboFinger" & i.ToString & "Relay2", True).OfType(Of ComboBox).FirstOrDefault, ComboBox).Text = dicActions2(byteOps(i) And &HA)
+                Me.Controls.Find("ComboFinger" & i.ToString & "Relay1", True).OfType(Of ComboBox).FirstOrDefault.Text = dicActions1(byteOps(i) And &H5)
+                Me.Controls.Find("ComboFinger" & i.ToString & "Relay2", True).OfType(Of ComboBox).FirstOrDefault.Text = dicActions2(byteOps(i) And &HA)
             Next
             For i = 0 To 9
 
                 dgvFingers(colRelay1Operation.Index, i).Value = dicActions1(byteOps(i + 1) And &H5)
                 dgvFingers(colRelay2Operation.Index, i).Value = dicActions2(byteOps(i + 1) And &HA)
-                ' &HC9 is the value USB enrollment writes to Q, so only those slots show "B100".
-                If CByte(rowUser("Q" & i.ToString)) = &HC9 Then
+                ' TemplateTypes.DP is the value enrollment writes to Q, so only those slots show "B100".
+                If CByte(rowUser("Q" & i.ToString)) = TemplateTypes.DP Then
                     dgvFingers.Rows(i).Cells("colFingerType").Value = "B100"
                 Else
                     dgvFingers.Rows(i).Cells("colFingerType").Value = ""
@@ -256,7 +256,6 @@ Partial Public Class frmUsers
                 dt2.Columns.Remove("Foto")
                 dt2.Columns.Remove("Operations")
                 For i = 0 To 9
-                    i.ToString()
                     dt2.Columns.Remove(String.Format("F{0}", i))
                     dt2.Columns.Remove(String.Format("Q{0}", i))
                 Next
@@ -366,7 +365,7 @@ Partial Public Class frmUsers
                     ' Bit 7 is set whenever any Bluetooth option is on. Example: options 0 and 2
                     ' give 1 + 4 + 128 = 133. RowEnter reads only bits 0–5, so bit 7 never ticks a
                     ' box.
-                    If ops(0) > 0 Then ops(0) += &H80
+                    If ops(0) > 0 Then ops(0) += Permissions.BluetoothAccess
                     rowUser("Operations") = Join(Array.ConvertAll(ops, Function(x) x.ToString), ",")
 
                     daUsers.Update(dtUsers)
@@ -411,7 +410,7 @@ Partial Public Class frmUsers
             dgvUsers_RowEnter(Me, New System.Windows.Forms.DataGridViewCellEventArgs(dgvUsers.CurrentCell.ColumnIndex, dgvUsers.CurrentRow.Index))
         End If
     End Sub
-#Region "Close, myWaitTimer"
+#Region "Close, tmrWait"
     Private Sub btnClose_Click(sender As Object, e As EventArgs) Handles btnClose.Click
         Me.Close()
     End Sub
@@ -430,7 +429,7 @@ Partial Public Class frmUsers
         ' The USB enroll column shows only for B100ProxHID, and the card button is disabled only
         ' for NA.
         dgvFingers.Columns.Item(colUSBEnroll.Index).Visible = readertype = ConstantsUSB.READER_ID.B100ProxHID
-        btnUSBCard.Enabled = If(readertype = ConstantsUSB.READER_ID.NA, False, True)
+        btnUSBCard.Enabled = readertype <> ConstantsUSB.READER_ID.NA
         Select Case readertype
             Case ConstantsUSB.READER_ID.B100ProxHID
                 btnUSBCard.Image = My.Resources.imgB100PROXUSB
@@ -477,7 +476,7 @@ Partial Public Class frmUsers
                 ' The template is stored as comma-separated decimal byte values and written to the
                 ' database immediately.
                 rowUser("F" & finger.ToString) = String.Join(",", Array.ConvertAll(retFingerData.Template, Function(x) x.ToString))
-                rowUser("Q" & finger.ToString) = CByte(&HC9)
+                rowUser("Q" & finger.ToString) = TemplateTypes.DP
                 daUsers.Update(dtUsers)
                 dgvFingers.Rows(finger).Cells.Item("ColFingerType").Value = "B100"
                 lblEnrolledFingers.Text = String.Format("{0} {1}", My.Resources.EnrolledFingers, getFingerCount)

@@ -8,9 +8,6 @@ Imports Windows.Storage.Streams
 Partial Public Class frmUsers
     Inherits Form
 
-#Region "Variables"
-#End Region
-
 #Region "Bluetooth Functions"
     ''' <summary>
     ''' Reassembles reader frames that arrive split across notifications. The layout is a type byte,
@@ -18,40 +15,39 @@ Partial Public Class frmUsers
     ''' waiting for a new frame, 1 a partial frame, and 2 a complete frame whose checksum matched.
     ''' </summary>
     Private Sub Characteristic_ValueChanged(ByVal sender As GattCharacteristic, ByVal args As GattValueChangedEventArgs)
-        Static dr As Integer, ds As New List(Of Byte)
+        Static iLength As Integer, recData As New List(Of Byte)
 
         Try
             Dim DatReceived(args.CharacteristicValue.Length - 1) As Byte
             ' The frame buffer itself is the lock, the same object for every notification.
-            SyncLock ds
+            SyncLock recData
                 CryptographicBuffer.CopyToByteArray(args.CharacteristicValue, DatReceived)
                 ' A new frame only starts when RxStatus is 0, so later fragments append to the
                 ' same static buffer.
-                If RxStatus = 0 Then ds.Clear()
-                ds.AddRange(DatReceived)
+                If RxStatus = 0 Then recData.Clear()
+                recData.AddRange(DatReceived)
                 If RxStatus = 0 Then
-                    If ds.Count < 3 Then
-                        ds.Clear()
+                    If recData.Count < 3 Then
+                        recData.Clear()
                         Exit Sub
                     End If
                     ' For example, header bytes 174,16,0 give a length of 16, so the frame needs
                     ' 20 bytes in total.
-                    dr = ds(1) + (CInt(ds(2)) << 8)
+                    iLength = recData(1) + (CInt(recData(2)) << 8)
                 End If
-                If ds.Count >= (dr + 4) Then
-                    ReDim ReceivedData(dr - 1)
-                    ds.CopyTo(3, ReceivedData, 0, dr)
-                    ' Type 173 is decrypted with PrivateKey and type 174 with SessionKey. Any
-                    ' other type is kept as received.
-                    Select Case ds(0)
-                        Case 173
+                If recData.Count >= (iLength + 4) Then
+                    ReDim ReceivedData(iLength - 1)
+                    recData.CopyTo(3, ReceivedData, 0, iLength)
+                    ' Any other frame type is kept as received.
+                    Select Case recData(0)
+                        Case BleFramePrivateKey
                             ReceivedData = fnDecrypt(ReceivedData, PrivateKey)
-                        Case 174
+                        Case BleFrameSessionKey
                             ReceivedData = fnDecrypt(ReceivedData, SessionKey)
                     End Select
                     ' The checksum covers the decrypted payload. A mismatch drops the frame and
                     ' waits for a new one.
-                    If FnChecksum(ReceivedData) = ds(dr + 3) Then RxStatus = 2 Else RxStatus = 0
+                    If FnChecksum(ReceivedData) = recData(iLength + 3) Then RxStatus = 2 Else RxStatus = 0
                 Else
                     RxStatus = 1
                 End If
@@ -131,14 +127,14 @@ Partial Public Class frmUsers
 
 
     ''' <summary>
-    ''' Counts across every row in dtUsers, not only the current user. A Q0 to Q9 value of 201 marks
+    ''' Counts across every row in dtUsers, not only the current user. A Q0 to Q9 value of TemplateTypes.DP marks
     ''' an enrolled finger. A DBNull in any of these columns throws.
     ''' </summary>
     Public Function getFingerCount() As Integer
         Dim FingerCount As Integer = 0
         For Each crow As DataRow In dtUsers.Rows
             For i As Integer = 0 To 9
-                If CInt(crow(String.Format("Q{0}", i))) = 201 Then FingerCount += 1
+                If CInt(crow(String.Format("Q{0}", i))) = TemplateTypes.DP Then FingerCount += 1
             Next
         Next
         Return FingerCount
@@ -187,9 +183,7 @@ Partial Public Class frmUsers
                 ' A reply longer than 9 bytes is a card number. A shorter reply carries an error
                 ' code in its first four bytes.
                 If scanObject.Length > 9 Then
-                    errBle = 255
-                    Dim barcode As Decimal = ByteArrayToDecimal(scanObject)
-                    ID = barcode.ToString
+                    ID = ByteArrayToDecimal(scanObject).ToString
                 Else
                     errBle = BitConverter.ToInt32(scanObject, 0)
                 End If
@@ -249,11 +243,10 @@ Partial Public Class frmUsers
                 Dim fingerObj As Byte() = Await GetFingerByScan(30)
                 ' A reply longer than 4 bytes is a template. A shorter reply is an error code.
                 If fingerObj.Length > 4 Then
-                    errBle = 255
-                    ' The template is stored as comma-separated byte values, and Q is set to 201
-                    ' so getFingerCount counts it.
+                    ' The template is stored as comma-separated byte values, and Q is set to
+                    ' TemplateTypes.DP so getFingerCount counts it.
                     rowUser("F" & finger.ToString) = Join(Array.ConvertAll(fingerObj, Function(x) x.ToString), ",")
-                    rowUser("Q" & finger.ToString) = CByte(201)
+                    rowUser("Q" & finger.ToString) = TemplateTypes.DP
                     daUsers.Update(dtUsers)
                     ' The grid row index equals the finger number.
                     dgvFingers.Item(colFingerType.Index, finger).Value = "B100"
