@@ -1,6 +1,6 @@
 ''' <summary>
 ''' Asks for a reader's new admin password (8 characters, typed twice), for "Change admin password
-''' online" in frmReaders (frmReaders.4.vb), which sends txtNewKey.Text to the reader when this
+''' online" in frmReaders (frmReaders.Password.vb), which sends txtNewKey.Text to the reader when this
 ''' dialog returns OK. Save returns OK only when both boxes hold the same 8 characters; Cancel
 ''' returns Cancel.
 ''' </summary>

@@ -151,7 +151,7 @@ Namespace Global.Windows.Foundation
 End Namespace
 
 Namespace Global.Windows.System
-    ' Imported by frmReaders.9.vb; only needs to exist.
+    ' Imported by frmReaders.Firmware.vb; only needs to exist.
     Public Enum DispatcherQueuePriority
         Low = -10
         Normal = 0

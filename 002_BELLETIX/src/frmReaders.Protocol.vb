@@ -3,7 +3,7 @@ Imports System.Reflection
 Imports Windows.Devices.Bluetooth.GenericAttributeProfile
 
 ''' <summary>
-''' The Bluetooth members the commands of frmReaders.3 to .9 call: connection housekeeping, the
+''' The Bluetooth members the reader commands of frmReaders call: connection housekeeping, the
 ''' login (key exchange, see modBLE), the write, and the reader commands. Every
 ''' function returns 255 when the reader did it, else an error code shown as BLEError&lt;code&gt;:
 ''' 7 exception, 10 write refused, 13 reply to another command, 14 no reply in time, or the
@@ -81,7 +81,7 @@ Partial Public Class frmReaders
     End Function
 
     ''' <summary>
-    ''' Sends a frame and waits for the reply as the commands of frmReaders.8.vb do. Returns the
+    ''' Sends a frame and waits for the reply as the commands of frmReaders.Commands.vb do. Returns the
     ''' reply's status byte, 13 when the reply echoes another command, noReplyCode on timeout.
     ''' </summary>
     Private Async Function RequestAsync(frame As Byte(), cmd As Byte, timeoutMs As Integer, noReplyCode As Integer) As Task(Of Integer)

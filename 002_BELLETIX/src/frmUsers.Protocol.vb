@@ -3,7 +3,7 @@ Imports System.Reflection
 
 ''' <summary>
 ''' Bluetooth members of frmUsers for reading a card or a finger on a BioBLUE reader
-''' (frmUsers.4.vb): connect to ReaderSerial, log in with PairingKey and ReaderPassword, scan. The
+''' (frmUsers.Bluetooth.vb): connect to ReaderSerial, log in with PairingKey and ReaderPassword, scan. The
 ''' frames and the login are those of frmReaders (modBLE). Codes: 255 done, else BLEError&lt;code&gt;.
 ''' </summary>
 Partial Public Class frmUsers
