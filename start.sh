@@ -3,6 +3,6 @@
 set -euo pipefail
 cd "$(dirname "$0")"
 export MONO_IOMAP=all
-dotnet build 002_BELLETIX/src/BELLETIX.vbproj -nologo -v q >/dev/null
-if [ -n "${DISPLAY:-}" ]; then exec mono 002_BELLETIX/src/bin/Debug/net48/BELLETIX.exe "$@"
-else exec xvfb-run -a -s "-screen 0 1280x900x24" mono 002_BELLETIX/src/bin/Debug/net48/BELLETIX.exe "$@"; fi
+dotnet build BELLETIX/src/BELLETIX.vbproj -nologo -v q >/dev/null
+if [ -n "${DISPLAY:-}" ]; then exec mono BELLETIX/src/bin/Debug/net48/BELLETIX.exe "$@"
+else exec xvfb-run -a -s "-screen 0 1280x900x24" mono BELLETIX/src/bin/Debug/net48/BELLETIX.exe "$@"; fi

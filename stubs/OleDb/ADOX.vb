@@ -1,7 +1,7 @@
 ' Stand-in for the ADOX COM library's Catalog (Microsoft ADO Ext. for DDL and Security), which Mono
 ' cannot instantiate. Only Catalog.Create is called (modDatabase.CreateNewAccessSite): it makes a new,
 ' empty database file (SQLite, see AccessSql.vb) and fails if the file exists, as ADOX does.
-' The project's own interop declarations (Columns, _Collection, Column) are in 002_BELLETIX/src/ADOX.
+' The project's own interop declarations (Columns, _Collection, Column) are in BELLETIX/src/ADOX.
 Imports System.IO
 Imports System.Runtime.InteropServices
 
