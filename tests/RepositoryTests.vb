@@ -4,7 +4,7 @@ Imports BELLETIX
 Imports Ionic.Zip
 
 ''' <summary>
-''' The repository jobs (issue 9) from MDIMain's Repository menu with no site open: configuration,
+''' The repository jobs from MDIMain's Repository menu with no site open: configuration,
 ''' upload, download and restore, each through its form, and the checks download makes. The
 ''' repository is a new folder under /tmp (a forward-slash path, as a Linux user picks it).
 ''' </summary>

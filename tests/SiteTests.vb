@@ -3,7 +3,7 @@ Imports BELLETIX
 Imports R = BELLETIX.My.Resources.Resources
 
 ''' <summary>
-''' The site jobs (issue 4) run from MDIMain's toolbar as a user runs them: new, open with the site
+''' The site jobs run from MDIMain's toolbar as a user runs them: new, open with the site
 ''' password, close, delete, site options and access levels, each checked again in the site file
 ''' after closing and reopening the site. Every test deletes the sites it creates.
 ''' </summary>
