@@ -422,10 +422,10 @@ Public Class MDIMain
                     ' reuses a single instance.
                     If readersForm.rowReader Is Nothing OrElse readersForm.rowReader("Serial").ToString <> Hex(eventArgs.BluetoothAddress).PadLeft(12, "0"c) Then Exit For
                     readersForm.Invoke(Sub()
-                                   readersForm.flpBLEButtons.Enabled = False
-                                   readersForm.btnActivateDoor1.Enabled = False
-                                   readersForm.btnActivateDoor2.Enabled = False
-                               End Sub)
+                                           readersForm.flpBLEButtons.Enabled = False
+                                           readersForm.btnActivateDoor1.Enabled = False
+                                           readersForm.btnActivateDoor2.Enabled = False
+                                       End Sub)
                     Exit For
 
                 Next
@@ -438,11 +438,11 @@ Public Class MDIMain
                     For Each readersForm As frmReaders In MdiChildren.OfType(Of frmReaders)()
                         If readersForm.rowReader Is Nothing OrElse readersForm.rowReader("Serial").ToString <> Hex(eventArgs.BluetoothAddress).PadLeft(12, "0"c) Then Exit For
                         readersForm.Invoke(Sub()
-                                       readersForm.flpBLEButtons.Enabled = True
-                                       readersForm.btnActivateDoor1.Enabled = True
-                                       readersForm.btnActivateDoor2.Enabled = True
+                                               readersForm.flpBLEButtons.Enabled = True
+                                               readersForm.btnActivateDoor1.Enabled = True
+                                               readersForm.btnActivateDoor2.Enabled = True
 
-                                   End Sub)
+                                           End Sub)
                         Exit For
                     Next
 

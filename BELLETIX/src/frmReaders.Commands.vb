@@ -52,7 +52,8 @@ Partial Public Class frmReaders
             tmpList.Clear()
             'transaction
             tmpList.Add(BleFrameSessionKey)
-            ' The frame is laid out as BleFrameSessionKey, two header bytes, the ciphertext, then the checksum.
+            ' The frame is laid out as BleFrameSessionKey, two header bytes, the ciphertext, then the
+            ' checksum.
             tmpList.AddRange({&HB0, &H0})
             tmpList.AddRange(Encr)
             tmpList.Add(bytChecksum)
